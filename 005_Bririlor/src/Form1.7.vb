@@ -1,0 +1,714 @@
+Imports TalroRix_Tag
+Imports TalroRix.UI
+Imports TalroRix.ADSI
+Imports TalroRix.Common
+Imports System.Data.SqlClient
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponentPart4()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Form1))
+        Me.Button6.Size = New System.Drawing.Size(89, 33)
+        Me.Button6.TabIndex = 65
+        Me.Button6.Text = "Kayıt Getir"
+        Me.Knob1.AllowThrowExceptions = False
+        Me.Knob1.Border = TalroRix.VI.Border.Raised
+        Me.Knob1.CancelBlock = False
+        Me.Knob1.Caption = New TalroRix.VI.Caption(False, TalroRix.VI.CaptionPlacement.Left, "", New System.Drawing.Font("Arial", 8.0!), System.Drawing.Color.Black, TalroRix.VI.TextDisplayStyle.Normal)
+        Me.Knob1.ControlIn = True
+        Me.Knob1.ControlName = ""
+        Me.Knob1.ControlSurface = TalroRix.VI.ControlSurface.Face
+        Me.Knob1.DisplayValue = New TalroRix.VI.ReadOnlyDisplay(False, New System.Drawing.Font("Arial", 8.0!), System.Drawing.Color.Black, TalroRix.VI.TextDisplayStyle.Normal, 0)
+        Me.Knob1.FaceColor = System.Drawing.SystemColors.Control
+        Me.Knob1.FormName = ""
+        Me.Knob1.InputValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.Knob1.LabelFont = New System.Drawing.Font("Arial", 8.0!)
+        Me.Knob1.LabelPrecision = 0
+        Me.Knob1.Location = New System.Drawing.Point(0, 0)
+        Me.Knob1.MajorTickCount = 9
+        Me.Knob1.MaxValue = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.Knob1.MinorTickCount = 0
+        Me.Knob1.MinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.Knob1.Movement = TalroRix.VI.Movement.Discrete
+        Me.Knob1.Name = "Knob1"
+        Me.Knob1.Namespace = Nothing
+        Me.Knob1.TalroRix_Tag = Nothing
+        Me.Knob1.StepSize = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.Knob1.TabIndex = 0
+        Me.GroupBox1.Controls.Add(Me.RadioButton5)
+        Me.GroupBox1.Controls.Add(Me.RadioButton4)
+        Me.GroupBox1.Controls.Add(Me.RadioButton3)
+        Me.GroupBox1.Controls.Add(Me.RadioButton2)
+        Me.GroupBox1.Controls.Add(Me.RadioButton1)
+        Me.GroupBox1.Location = New System.Drawing.Point(64, 536)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(128, 152)
+        Me.GroupBox1.TabIndex = 67
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "X axis scale (Sn.)"
+        RadioButton5.Location = New System.Drawing.Point(16, 120)
+        RadioButton5.Name = "RadioButton5"
+        RadioButton5.TabIndex = 71
+        RadioButton5.Text = "100.000 Saniye"
+        RadioButton4.Location = New System.Drawing.Point(16, 96)
+        RadioButton4.Name = "RadioButton4"
+        RadioButton4.TabIndex = 70
+        RadioButton4.Text = "10.000 Saniye"
+        RadioButton3.Location = New System.Drawing.Point(16, 72)
+        RadioButton3.Name = "RadioButton3"
+        RadioButton3.TabIndex = 69
+        RadioButton3.Text = "1.000 Saniye"
+        RadioButton2.Checked = True
+        RadioButton2.Location = New System.Drawing.Point(16, 48)
+        RadioButton2.Name = "RadioButton2"
+        RadioButton2.TabIndex = 68
+        RadioButton2.TabStop = True
+        RadioButton2.Text = "100 Saniye"
+        RadioButton1.Location = New System.Drawing.Point(16, 24)
+        RadioButton1.Name = "RadioButton1"
+        RadioButton1.TabIndex = 67
+        RadioButton1.Text = "10 Saniye"
+        Wire17.AllowThrowExceptions = False
+        Wire17.Beep = False
+        Wire17.CancelBlock = False
+        Wire17.ControlName = "Wire17"
+        Wire17.Enable = True
+        Wire17.FormName = "Form1"
+        Wire17.Namespace = ""
+        Wire17.OneShotEnable = False
+        Wire17.Sink = "Form1.StripChart1"
+        Wire17.SinkProperty = "Value"
+        Wire17.Source = "Form1.NumericText1"
+        Wire17.SourceGroup = 1
+        Wire17.SourceProperty = "Value"
+        Wire17.TriggerEvent = "DataReady"
+        Wire17.Value = Nothing
+        Wire52.AllowThrowExceptions = False
+        Wire52.Beep = False
+        Wire52.CancelBlock = False
+        Wire52.ControlName = "Wire52"
+        Wire52.Enable = True
+        Wire52.FormName = ""
+        Wire52.Namespace = ""
+        Wire52.OneShotEnable = False
+        Wire52.Sink = "Form1.AppendArray1"
+        Wire52.SinkProperty = "ClearArray"
+        Wire52.Source = "Form1.Button2"
+        Wire52.SourceGroup = 1
+        Wire52.SourceProperty = "Value"
+        Wire52.TriggerEvent = "DataReady"
+        Wire52.Value = Nothing
+        Wire53.AllowThrowExceptions = False
+        Wire53.Beep = False
+        Wire53.CancelBlock = False
+        Wire53.ControlName = "Wire53"
+        Wire53.Enable = True
+        Wire53.FormName = ""
+        Wire53.Namespace = ""
+        Wire53.OneShotEnable = False
+        Wire53.Sink = "Form1.AppendArray3"
+        Wire53.SinkProperty = "ClearArray"
+        Wire53.Source = "Form1.Button2"
+        Wire53.SourceGroup = 1
+        Wire53.SourceProperty = "Value"
+        Wire53.TriggerEvent = "DataReady"
+        Wire53.Value = Nothing
+        Wire82.AllowThrowExceptions = False
+        Wire82.Beep = False
+        Wire82.CancelBlock = False
+        Wire82.ControlName = "Wire82"
+        Wire82.Enable = True
+        Wire82.FormName = ""
+        Wire82.Namespace = ""
+        Wire82.OneShotEnable = False
+        Wire82.Sink = "Form1.AppendArray4"
+        Wire82.SinkProperty = "ClearArray"
+        Wire82.Source = "Form1.Button2"
+        Wire82.SourceGroup = 1
+        Wire82.SourceProperty = "Value"
+        Wire82.TriggerEvent = "DataReady"
+        Wire82.Value = Nothing
+        Wire83.AllowThrowExceptions = False
+        Wire83.Beep = False
+        Wire83.CancelBlock = False
+        Wire83.ControlName = "Wire83"
+        Wire83.Enable = True
+        Wire83.FormName = ""
+        Wire83.Namespace = ""
+        Wire83.OneShotEnable = False
+        Wire83.Sink = "Form1.AppendArray5"
+        Wire83.SinkProperty = "ClearArray"
+        Wire83.Source = "Form1.Button2"
+        Wire83.SourceGroup = 1
+        Wire83.SourceProperty = "Value"
+        Wire83.TriggerEvent = "DataReady"
+        Wire83.Value = Nothing
+        Wire84.AllowThrowExceptions = False
+        Wire84.Beep = False
+        Wire84.CancelBlock = False
+        Wire84.ControlName = "Wire84"
+        Wire84.Enable = True
+        Wire84.FormName = ""
+        Wire84.Namespace = ""
+        Wire84.OneShotEnable = False
+        Wire84.Sink = "Form1.AppendArray6"
+        Wire84.SinkProperty = "ClearArray"
+        Wire84.Source = "Form1.Button2"
+        Wire84.SourceGroup = 1
+        Wire84.SourceProperty = "Value"
+        Wire84.TriggerEvent = "DataReady"
+        Wire84.Value = Nothing
+        Wire85.AllowThrowExceptions = False
+        Wire85.Beep = False
+        Wire85.CancelBlock = False
+        Wire85.ControlName = "Wire85"
+        Wire85.Enable = True
+        Wire85.FormName = ""
+        Wire85.Namespace = ""
+        Wire85.OneShotEnable = False
+        Wire85.Sink = "Form1.AppendArray7"
+        Wire85.SinkProperty = "ClearArray"
+        Wire85.Source = "Form1.Button2"
+        Wire85.SourceGroup = 1
+        Wire85.SourceProperty = "Value"
+        Wire85.TriggerEvent = "DataReady"
+        Wire85.Value = Nothing
+        Wire86.AllowThrowExceptions = False
+        Wire86.Beep = False
+        Wire86.CancelBlock = False
+        Wire86.ControlName = "Wire86"
+        Wire86.Enable = True
+        Wire86.FormName = ""
+        Wire86.Namespace = ""
+        Wire86.OneShotEnable = False
+        Wire86.Sink = "Form1.AppendArray8"
+        Wire86.SinkProperty = "ClearArray"
+        Wire86.Source = "Form1.Button2"
+        Wire86.SourceGroup = 1
+        Wire86.SourceProperty = "Value"
+        Wire86.TriggerEvent = "DataReady"
+        Wire86.Value = Nothing
+        Wire87.AllowThrowExceptions = False
+        Wire87.Beep = False
+        Wire87.CancelBlock = False
+        Wire87.ControlName = "Wire87"
+        Wire87.Enable = True
+        Wire87.FormName = ""
+        Wire87.Namespace = ""
+        Wire87.OneShotEnable = False
+        Wire87.Sink = "Form1.AppendArray9"
+        Wire87.SinkProperty = "ClearArray"
+        Wire87.Source = "Form1.Button2"
+        Wire87.SourceGroup = 1
+        Wire87.SourceProperty = "Value"
+        Wire87.TriggerEvent = "DataReady"
+        Wire87.Value = Nothing
+        Wire88.AllowThrowExceptions = False
+        Wire88.Beep = False
+        Wire88.CancelBlock = False
+        Wire88.ControlName = "Wire88"
+        Wire88.Enable = True
+        Wire88.FormName = ""
+        Wire88.Namespace = ""
+        Wire88.OneShotEnable = False
+        Wire88.Sink = "Form1.AppendArray10"
+        Wire88.SinkProperty = "ClearArray"
+        Wire88.Source = "Form1.Button2"
+        Wire88.SourceGroup = 1
+        Wire88.SourceProperty = "Value"
+        Wire88.TriggerEvent = "DataReady"
+        Wire88.Value = Nothing
+        Wire89.AllowThrowExceptions = False
+        Wire89.Beep = False
+        Wire89.CancelBlock = False
+        Wire89.ControlName = "Wire89"
+        Wire89.Enable = True
+        Wire89.FormName = ""
+        Wire89.Namespace = ""
+        Wire89.OneShotEnable = False
+        Wire89.Sink = "Form1.AppendArray11"
+        Wire89.SinkProperty = "ClearArray"
+        Wire89.Source = "Form1.Button2"
+        Wire89.SourceGroup = 1
+        Wire89.SourceProperty = "Value"
+        Wire89.TriggerEvent = "DataReady"
+        Wire89.Value = Nothing
+        Timer2.Enabled = True
+        Timer2.Interval = 3000
+
+        ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        ComboBox1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        ComboBox1.Location = New System.Drawing.Point(16, 6)
+        ComboBox1.Name = "ComboBox1"
+        ComboBox1.Size = New System.Drawing.Size(72, 21)
+        ComboBox1.TabIndex = 68
+
+        GroupBox2.BackColor = System.Drawing.SystemColors.ActiveBorder
+        GroupBox2.Controls.Add(Me.Button8)
+        GroupBox2.Controls.Add(Me.Button5)
+        GroupBox2.Controls.Add(Me.Label5)
+        GroupBox2.Controls.Add(Me.ComboBox1)
+        GroupBox2.Controls.Add(Me.Button2)
+        GroupBox2.Controls.Add(Me.Button4)
+        GroupBox2.Controls.Add(Me.Button6)
+        GroupBox2.Controls.Add(Me.Panel1)
+        GroupBox2.Controls.Add(Me.Label6)
+        GroupBox2.Location = New System.Drawing.Point(8, 0)
+        GroupBox2.Name = "GroupBox2"
+        GroupBox2.Size = New System.Drawing.Size(760, 48)
+        GroupBox2.TabIndex = 69
+        GroupBox2.TabStop = False
+
+        Button8.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Button8.Location = New System.Drawing.Point(632, 10)
+        Button8.Name = "Button8"
+        Button8.Size = New System.Drawing.Size(57, 33)
+        Button8.TabIndex = 76
+        Button8.Text = "Detay"
+
+
+        Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Button5.Location = New System.Drawing.Point(569, 10)
+        Button5.Name = "Button5"
+        Button5.Size = New System.Drawing.Size(59, 33)
+        Button5.TabIndex = 75
+        Button5.Text = "Anlık Kayıt Al"
+
+
+        Label5.Location = New System.Drawing.Point(8, 30)
+        Label5.Name = "Label5"
+        Label5.Size = New System.Drawing.Size(119, 11)
+        Label5.TabIndex = 74
+
+        Panel1.BackColor = System.Drawing.SystemColors.Control
+        Panel1.Controls.Add(Me.TextBox4)
+        Panel1.Controls.Add(Me.Label2)
+        Panel1.Controls.Add(Me.ComboBox2)
+        Panel1.Controls.Add(Me.TextBox3)
+        Panel1.Controls.Add(Me.Label3)
+        Panel1.Controls.Add(Me.Button3)
+        Panel1.Controls.Add(Me.Label1)
+        Panel1.Controls.Add(Me.Label4)
+        Panel1.Location = New System.Drawing.Point(229, 7)
+        Panel1.Name = "Panel1"
+        Panel1.Size = New System.Drawing.Size(280, 39)
+        Panel1.TabIndex = 73
+
+        TextBox4.Location = New System.Drawing.Point(143, 15)
+        TextBox4.Name = "TextBox4"
+        TextBox4.Size = New System.Drawing.Size(56, 20)
+        TextBox4.TabIndex = 69
+        TextBox4.Text = ""
+
+        Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Label2.Location = New System.Drawing.Point(159, 1)
+        Label2.Name = "Label2"
+        Label2.Size = New System.Drawing.Size(40, 16)
+        Label2.TabIndex = 72
+        Label2.Text = "Max"
+
+        ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        ComboBox2.Location = New System.Drawing.Point(7, 14)
+        ComboBox2.Name = "ComboBox2"
+        ComboBox2.Size = New System.Drawing.Size(72, 21)
+        ComboBox2.TabIndex = 71
+
+        TextBox3.Location = New System.Drawing.Point(79, 14)
+        TextBox3.Name = "TextBox3"
+        TextBox3.Size = New System.Drawing.Size(56, 20)
+        TextBox3.TabIndex = 69
+        TextBox3.Text = ""
+
+        Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Label3.Location = New System.Drawing.Point(15, 1)
+        Label3.Name = "Label3"
+        Label3.Size = New System.Drawing.Size(56, 16)
+        Label3.TabIndex = 72
+        Label3.Text = "Kanal No"
+
+        Button3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Button3.Location = New System.Drawing.Point(229, 5)
+        Button3.Name = "Button3"
+        Button3.Size = New System.Drawing.Size(48, 32)
+        Button3.TabIndex = 70
+        Button3.Text = "Yazdır"
+
+        Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Label1.Location = New System.Drawing.Point(92, 1)
+        Label1.Name = "Label1"
+        Label1.Size = New System.Drawing.Size(40, 16)
+        Label1.TabIndex = 72
+        Label1.Text = "Min"
+
+        Label4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Label4.Location = New System.Drawing.Point(197, 1)
+        Label4.Name = "Label4"
+        Label4.Size = New System.Drawing.Size(26, 16)
+        Label4.TabIndex = 72
+        Label4.Text = "(sn)"
+
+        Label6.Location = New System.Drawing.Point(144, 29)
+        Label6.Name = "Label6"
+        Label6.Size = New System.Drawing.Size(118, 13)
+        Label6.TabIndex = 74
+
+        ListBox1.Location = New System.Drawing.Point(552, 344)
+        ListBox1.Name = "ListBox1"
+        ListBox1.Size = New System.Drawing.Size(136, 69)
+        ListBox1.TabIndex = 70
+
+        'Panel2
+        Panel2.Controls.Add(Me.Button10)
+        Panel2.Controls.Add(Me.Button9)
+        Panel2.Controls.Add(Me.Button7)
+        Panel2.Controls.Add(Me.AxMSFlexGrid1)
+        Panel2.Controls.Add(Me.Label7)
+        Panel2.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Panel2.Location = New System.Drawing.Point(152, 152)
+        Panel2.Name = "Panel2"
+        Panel2.Size = New System.Drawing.Size(752, 432)
+        Panel2.TabIndex = 71
+        Panel2.Visible = False
+
+        Button10.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Button10.Location = New System.Drawing.Point(376, 40)
+        Button10.Name = "Button10"
+        Button10.Size = New System.Drawing.Size(96, 32)
+        Button10.TabIndex = 4
+        Button10.Text = "TEMİZLE"
+
+        Button9.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Button9.Location = New System.Drawing.Point(264, 40)
+        Button9.Name = "Button9"
+        Button9.Size = New System.Drawing.Size(104, 32)
+        Button9.TabIndex = 3
+        Button9.Text = "YAZDIR"
+
+        Button7.Location = New System.Drawing.Point(712, 8)
+        Button7.Name = "Button7"
+        Button7.Size = New System.Drawing.Size(32, 24)
+        Button7.TabIndex = 2
+        Button7.Text = "X"
+
+        AxMSFlexGrid1.ContainingControl = Me
+        AxMSFlexGrid1.Location = New System.Drawing.Point(8, 72)
+        AxMSFlexGrid1.Name = "AxMSFlexGrid1"
+        AxMSFlexGrid1.OcxState = CType(resources.GetObject("AxMSFlexGrid1.OcxState"), System.Windows.Forms.AxHost.State)
+        AxMSFlexGrid1.Size = New System.Drawing.Size(736, 352)
+        AxMSFlexGrid1.TabIndex = 0
+
+        Label7.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Label7.Location = New System.Drawing.Point(256, 8)
+        Label7.Name = "Label7"
+        Label7.Size = New System.Drawing.Size(224, 23)
+        Label7.TabIndex = 1
+        Label7.Text = "ANLIK KAYITLAR"
+        Label7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+
+
+        ToggleSwitch2.AllowThrowExceptions = False
+        ToggleSwitch2.BackColor = System.Drawing.SystemColors.Control
+        ToggleSwitch2.Border = TalroRix.VI.Border.Raised
+        ToggleSwitch2.CancelBlock = False
+        ToggleSwitch2.Caption = New TalroRix.VI.Caption(True, TalroRix.VI.CaptionPlacement.Left, "Grf.Data Al/Alma", New System.Drawing.Font("Arial", 8.0!), System.Drawing.Color.Blue, TalroRix.VI.TextDisplayStyle.Normal)
+        ToggleSwitch2.ControlIn = True
+        ToggleSwitch2.ControlName = "ToggleSwitch2"
+        ToggleSwitch2.ControlSurface = TalroRix.VI.ControlSurface.Face
+        ToggleSwitch2.Enabled = False
+        ToggleSwitch2.FormName = "Form1"
+        ToggleSwitch2.InputValue = False
+        ToggleSwitch2.Location = New System.Drawing.Point(776, 0)
+        ToggleSwitch2.Name = "ToggleSwitch2"
+        ToggleSwitch2.Namespace = Nothing
+        ToggleSwitch2.OffText = New TalroRix.VI.TextDisplay(True, "Data Alım Kapalı", New System.Drawing.Font("Arial", 8.0!), System.Drawing.Color.Red, TalroRix.VI.TextDisplayStyle.Normal)
+        ToggleSwitch2.OnText = New TalroRix.VI.TextDisplay(True, "Data Alım Açık", New System.Drawing.Font("Arial", 8.0!), System.Drawing.Color.Lime, TalroRix.VI.TextDisplayStyle.Normal)
+        ToggleSwitch2.Size = New System.Drawing.Size(112, 48)
+        ToggleSwitch2.TalroRix_Tag = Nothing
+        ToggleSwitch2.SwitchColor = System.Drawing.Color.Gray
+        ToggleSwitch2.TabIndex = 73
+        NumericText12.AllowDateTime = False
+        NumericText12.AllowFormattedNumeric = False
+        NumericText12.AllowHex = False
+        NumericText12.AllowThrowExceptions = False
+        NumericText12.BackColor = System.Drawing.Color.Yellow
+        NumericText12.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText12.CancelBlock = False
+        NumericText12.ControlIn = True
+        NumericText12.ControlName = "NumericText12"
+        NumericText12.FormName = "Form1"
+        NumericText12.InputText = "NumericText12"
+        NumericText12.Location = New System.Drawing.Point(640, 72)
+        NumericText12.Name = "NumericText12"
+        NumericText12.Namespace = Nothing
+        NumericText12.OutputOnLostFocus = False
+        NumericText12.SelectAllOnFocus = False
+        NumericText12.TalroRix_Tag = Nothing
+        NumericText12.TabIndex = 74
+        NumericText12.TabOnEnter = False
+        NumericText12.Text = "NumericText12"
+        NumericText12.Value = 0
+
+        Wire39.AllowThrowExceptions = False
+        Wire39.Beep = False
+        Wire39.CancelBlock = False
+        Wire39.ControlName = "Wire39"
+        Wire39.Enable = True
+        Wire39.FormName = "Form1"
+        Wire39.Namespace = ""
+        Wire39.OneShotEnable = False
+        Wire39.Sink = "Form1.AppendArray1"
+        Wire39.SinkProperty = "InputArray"
+        Wire39.Source = "Form1.NumericText12"
+        Wire39.SourceGroup = 1
+        Wire39.SourceProperty = "Value"
+        Wire39.TriggerEvent = "DataReady"
+        Wire39.Value = Nothing
+        NumericText13.AllowDateTime = False
+        NumericText13.AllowFormattedNumeric = False
+        NumericText13.AllowHex = False
+        NumericText13.AllowThrowExceptions = False
+        NumericText13.BackColor = System.Drawing.Color.Yellow
+        NumericText13.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText13.CancelBlock = False
+        NumericText13.ControlIn = True
+        NumericText13.ControlName = "NumericText13"
+        NumericText13.FormName = "Form1"
+        NumericText13.InputText = "NumericText13"
+        NumericText13.Location = New System.Drawing.Point(568, 112)
+        NumericText13.Name = "NumericText13"
+        NumericText13.Namespace = Nothing
+        NumericText13.OutputOnLostFocus = False
+        NumericText13.SelectAllOnFocus = False
+        NumericText13.TalroRix_Tag = Nothing
+        NumericText13.TabIndex = 75
+        NumericText13.TabOnEnter = False
+        NumericText13.Text = "NumericText13"
+        NumericText13.Value = 0
+        NumericText14.AllowDateTime = False
+        NumericText14.AllowFormattedNumeric = False
+        NumericText14.AllowHex = False
+        NumericText14.AllowThrowExceptions = False
+        NumericText14.BackColor = System.Drawing.Color.Yellow
+        NumericText14.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText14.CancelBlock = False
+        NumericText14.ControlIn = True
+        NumericText14.ControlName = "NumericText14"
+        NumericText14.FormName = "Form1"
+        NumericText14.InputText = "NumericText14"
+        NumericText14.Location = New System.Drawing.Point(600, 128)
+        NumericText14.Name = "NumericText14"
+        NumericText14.Namespace = Nothing
+        NumericText14.OutputOnLostFocus = False
+        NumericText14.SelectAllOnFocus = False
+        NumericText14.TalroRix_Tag = Nothing
+        NumericText14.TabIndex = 76
+        NumericText14.TabOnEnter = False
+        NumericText14.Text = "NumericText14"
+        NumericText14.Value = 0
+        NumericText15.AllowDateTime = False
+        NumericText15.AllowFormattedNumeric = False
+        NumericText15.AllowHex = False
+        NumericText15.AllowThrowExceptions = False
+        NumericText15.BackColor = System.Drawing.Color.Yellow
+        NumericText15.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText15.CancelBlock = False
+        NumericText15.ControlIn = True
+        NumericText15.ControlName = "NumericText15"
+        NumericText15.FormName = "Form1"
+        NumericText15.InputText = "NumericText15"
+        NumericText15.Location = New System.Drawing.Point(568, 104)
+        NumericText15.Name = "NumericText15"
+        NumericText15.Namespace = Nothing
+        NumericText15.OutputOnLostFocus = False
+        NumericText15.SelectAllOnFocus = False
+        NumericText15.TalroRix_Tag = Nothing
+        NumericText15.TabIndex = 77
+        NumericText15.TabOnEnter = False
+        NumericText15.Text = "NumericText15"
+        NumericText15.Value = 0
+        NumericText16.AllowDateTime = False
+        NumericText16.AllowFormattedNumeric = False
+        NumericText16.AllowHex = False
+        NumericText16.AllowThrowExceptions = False
+        NumericText16.BackColor = System.Drawing.Color.Yellow
+        NumericText16.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText16.CancelBlock = False
+        NumericText16.ControlIn = True
+        NumericText16.ControlName = "NumericText16"
+        NumericText16.FormName = "Form1"
+        NumericText16.InputText = "NumericText16"
+        NumericText16.Location = New System.Drawing.Point(608, 104)
+        NumericText16.Name = "NumericText16"
+        NumericText16.Namespace = Nothing
+        NumericText16.OutputOnLostFocus = False
+        NumericText16.SelectAllOnFocus = False
+        NumericText16.TalroRix_Tag = Nothing
+        NumericText16.TabIndex = 78
+        NumericText16.TabOnEnter = False
+        NumericText16.Text = "NumericText16"
+        NumericText16.Value = 0
+        NumericText17.AllowDateTime = False
+        NumericText17.AllowFormattedNumeric = False
+        NumericText17.AllowHex = False
+        NumericText17.AllowThrowExceptions = False
+        NumericText17.BackColor = System.Drawing.Color.Yellow
+        NumericText17.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText17.CancelBlock = False
+        NumericText17.ControlIn = True
+        NumericText17.ControlName = "NumericText17"
+        NumericText17.FormName = "Form1"
+        NumericText17.InputText = "NumericText17"
+        NumericText17.Location = New System.Drawing.Point(640, 96)
+        NumericText17.Name = "NumericText17"
+        NumericText17.Namespace = Nothing
+        NumericText17.OutputOnLostFocus = False
+        NumericText17.SelectAllOnFocus = False
+        NumericText17.TalroRix_Tag = Nothing
+        NumericText17.TabIndex = 79
+        NumericText17.TabOnEnter = False
+        NumericText17.Text = "NumericText17"
+        NumericText17.Value = 0
+        NumericText18.AllowDateTime = False
+        NumericText18.AllowFormattedNumeric = False
+        NumericText18.AllowHex = False
+        NumericText18.AllowThrowExceptions = False
+        NumericText18.BackColor = System.Drawing.Color.Yellow
+        NumericText18.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText18.CancelBlock = False
+        NumericText18.ControlIn = True
+        NumericText18.ControlName = "NumericText18"
+        NumericText18.FormName = "Form1"
+        NumericText18.InputText = "NumericText18"
+        NumericText18.Location = New System.Drawing.Point(600, 96)
+        NumericText18.Name = "NumericText18"
+        NumericText18.Namespace = Nothing
+        NumericText18.OutputOnLostFocus = False
+        NumericText18.SelectAllOnFocus = False
+        NumericText18.TalroRix_Tag = Nothing
+        NumericText18.TabIndex = 80
+        NumericText18.TabOnEnter = False
+        NumericText18.Text = "NumericText18"
+        NumericText18.Value = 0
+        NumericText19.AllowDateTime = False
+        NumericText19.AllowFormattedNumeric = False
+        NumericText19.AllowHex = False
+        NumericText19.AllowThrowExceptions = False
+        NumericText19.BackColor = System.Drawing.Color.Yellow
+        NumericText19.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText19.CancelBlock = False
+        NumericText19.ControlIn = True
+        NumericText19.ControlName = "NumericText19"
+        NumericText19.FormName = "Form1"
+        NumericText19.InputText = "NumericText19"
+        NumericText19.Location = New System.Drawing.Point(544, 80)
+        NumericText19.Name = "NumericText19"
+        NumericText19.Namespace = Nothing
+        NumericText19.OutputOnLostFocus = False
+        NumericText19.SelectAllOnFocus = False
+        NumericText19.TalroRix_Tag = Nothing
+        NumericText19.TabIndex = 81
+        NumericText19.TabOnEnter = False
+        NumericText19.Text = "NumericText19"
+        NumericText19.Value = 0
+        NumericText20.AllowDateTime = False
+        NumericText20.AllowFormattedNumeric = False
+        NumericText20.AllowHex = False
+        NumericText20.AllowThrowExceptions = False
+        NumericText20.BackColor = System.Drawing.Color.Yellow
+        NumericText20.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText20.CancelBlock = False
+        NumericText20.ControlIn = True
+        NumericText20.ControlName = "NumericText20"
+        NumericText20.FormName = "Form1"
+        NumericText20.InputText = "NumericText20"
+        NumericText20.Location = New System.Drawing.Point(640, 104)
+        NumericText20.Name = "NumericText20"
+        NumericText20.Namespace = Nothing
+        NumericText20.OutputOnLostFocus = False
+        NumericText20.SelectAllOnFocus = False
+        NumericText20.TalroRix_Tag = Nothing
+        NumericText20.TabIndex = 82
+        NumericText20.TabOnEnter = False
+        NumericText20.Text = "NumericText20"
+        NumericText20.Value = 0
+        NumericText21.AllowDateTime = False
+        NumericText21.AllowFormattedNumeric = False
+        NumericText21.AllowHex = False
+        NumericText21.AllowThrowExceptions = False
+        NumericText21.BackColor = System.Drawing.Color.Yellow
+        NumericText21.BadInputBackColor = System.Drawing.Color.Yellow
+        NumericText21.CancelBlock = False
+        NumericText21.ControlIn = True
+        NumericText21.ControlName = "NumericText21"
+        NumericText21.FormName = "Form1"
+        NumericText21.InputText = "NumericText21"
+        NumericText21.Location = New System.Drawing.Point(536, 104)
+        NumericText21.Name = "NumericText21"
+        NumericText21.Namespace = Nothing
+        NumericText21.OutputOnLostFocus = False
+        NumericText21.SelectAllOnFocus = False
+        NumericText21.TalroRix_Tag = Nothing
+        NumericText21.TabIndex = 83
+        NumericText21.TabOnEnter = False
+        NumericText21.Text = "NumericText21"
+        NumericText21.Value = 0
+        Wire65.AllowThrowExceptions = False
+        Wire65.Beep = False
+        Wire65.CancelBlock = False
+        Wire65.ControlName = "Wire65"
+        Wire65.Enable = True
+        Wire65.FormName = "Form1"
+        Wire65.Namespace = ""
+        Wire65.OneShotEnable = False
+        Wire65.Sink = "Form1.AppendArray3"
+        Wire65.SinkProperty = "InputArray"
+        Wire65.Source = "Form1.NumericText13"
+        Wire65.SourceGroup = 1
+        Wire65.SourceProperty = "Value"
+        Wire65.TriggerEvent = "DataReady"
+        Wire65.Value = Nothing
+        Wire66.AllowThrowExceptions = False
+        Wire66.Beep = False
+        Wire66.CancelBlock = False
+        Wire66.ControlName = "Wire66"
+        Wire66.Enable = True
+        Wire66.FormName = "Form1"
+        Wire66.Namespace = ""
+        Wire66.OneShotEnable = False
+        Wire66.Sink = "Form1.AppendArray4"
+        Wire66.SinkProperty = "InputArray"
+        Wire66.Source = "Form1.NumericText14"
+        Wire66.SourceGroup = 1
+        Wire66.SourceProperty = "Value"
+        Wire66.TriggerEvent = "DataReady"
+        Wire66.Value = Nothing
+        Wire67.AllowThrowExceptions = False
+        Wire67.Beep = False
+        Wire67.CancelBlock = False
+        Wire67.ControlName = "Wire67"
+        Wire67.Enable = True
+        Wire67.FormName = "Form1"
+        Wire67.Namespace = ""
+        Wire67.OneShotEnable = False
+        Wire67.Sink = "Form1.AppendArray5"
+        Wire67.SinkProperty = "InputArray"
+        Wire67.Source = "Form1.NumericText15"
+        Wire67.SourceGroup = 1
+        Wire67.SourceProperty = "Value"
+        Wire67.TriggerEvent = "DataReady"
+        Wire67.Value = Nothing
+        Wire68.AllowThrowExceptions = False
+        Wire68.Beep = False
+        Wire68.CancelBlock = False
+        Wire68.ControlName = "Wire68"
+        Wire68.Enable = True
+        Wire68.FormName = "Form1"
+        Wire68.Namespace = ""
+        Wire68.OneShotEnable = False
+        Wire68.Sink = "Form1.AppendArray6"
+
+    End Sub
+
+End Class
