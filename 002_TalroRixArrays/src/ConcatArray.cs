@@ -31,7 +31,7 @@ namespace TalroRix.Arrays
 
 			AddPin("InputArray1",PinType.In,PinGroup.None);
 			AddPin("InputArray2",PinType.In,PinGroup.None);
- 			AddPin("ArrayOutput",PinType.CInOut,1);
+ 			AddPin("OutputArray",PinType.CInOut,1);
 		}
 		#endregion
 

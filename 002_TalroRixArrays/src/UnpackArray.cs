@@ -30,7 +30,7 @@ namespace TalroRix.Arrays
 
 			AddPin("InputArray",  PinType.Input,  PinGroup.None);
 			AddPin("ArrayNumber", PinType.Input,  PinGroup.None);
-			AddPin("ArrayOutput", PinType.Output, 1   );			
+			AddPin("OutputArray", PinType.Output, 1   );			
 
 			m_propertyException = new ExceptionNotification();
 			m_operateException = new ExceptionNotification();
