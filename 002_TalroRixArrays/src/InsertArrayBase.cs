@@ -88,6 +88,9 @@ namespace TalroRix.Arrays
 						inputColumns = m_InputArray.GetLength(1);
 						inputRows = m_InputArray.GetLength(0);
 					}
+					// A 2-D input of one row is taken as the 1-D row it holds, as the merge below reads one row.
+					if(m_InputArray.Rank == 2 && inputRows == 1)
+						m_InputArray = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Cast<object>(m_InputArray));
 
 
 					// An empty one-dimensional accumulator counts as zero rows, so the first input
