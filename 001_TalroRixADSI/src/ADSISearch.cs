@@ -14,7 +14,7 @@ namespace TalroRix.ADSI
     /// </summary>
     [LicenseProviderAttribute(typeof(TalroRixLicenseProvider))]
     [ToolboxBitmap(typeof(ADSISearch))]
-    public class ADSISearch : Component
+    public class ADSISearch : TalroRix.Component
     {
         /// <summary>
         /// Occurs when data read from the Active Directory is available.  The results of the search are passed 
@@ -60,6 +60,28 @@ namespace TalroRix.ADSI
             // constructor sets "No Errors." with a period, so that value does not match here.
             if (m_status == "No Errors")
                 RaiseEvent(DataReady, 1);
+        }
+
+        /// <summary>
+        /// Searches the subtree under Path with the search string and gives the entries found.
+        /// </summary>
+        protected override void RunBlock()
+        {
+            m_status = "No Errors";
+            try
+            {
+                SearchResultCollection results = new DirectorySearcher(new DirectoryEntry(m_strPath), m_strSearchString).FindAll();
+                DirectoryEntry[] entries = new DirectoryEntry[results.Count];
+                for (int i = 0; i < entries.Length; i++)
+                    entries[i] = results[i].GetDirectoryEntry();
+                m_Entries = entries;
+                m_nCount = entries.Length;
+            }
+            catch (Exception e)
+            {
+                m_status = e.Message;
+                ReportError(e);
+            }
         }
 
         /// <summary>

@@ -670,6 +670,44 @@ namespace TalroRix.ADSI
 				RaiseEvent(DataReadyEvent, RunStyle.Normal);
 			}
 		}
+
+		/// <summary>
+		/// Copies the entry, with all its values, under the parent entry
+		/// </summary>
+		protected override void RunBlock()
+		{
+			m_status = "No Errors";
+			try
+			{
+				DirectoryEntry entry = m_bUseEntry ? m_Entry : FindEntry(m_strPath, m_strSearchString);
+				DirectoryEntry parent = m_bUseParentEntry ? m_ParentEntry : FindEntry(m_strParentPath, m_strParentSearchString);
+				// Mono's DirectoryEntry.CopyTo is not implemented, so the copy is made by hand.
+				DirectoryEntry copy = parent.Children.Add(entry.Name, entry.SchemaClassName);
+				foreach (string name in entry.Properties.PropertyNames)
+					foreach (object val in entry.Properties[name])
+						copy.Properties[name].Add(val);
+				copy.CommitChanges();
+			}
+			catch (Exception ex)
+			{
+				m_status = ex.Message;
+				ReportError(ex);
+			}
+		}
+
+		/// <summary>
+		/// The entry at path, or with a search string the first entry under path that matches it
+		/// </summary>
+		private DirectoryEntry FindEntry(string path, string search)
+		{
+			DirectoryEntry entry = new DirectoryEntry(path);
+			if (search == "")
+				return entry;
+			SearchResult result = new DirectorySearcher(entry, search).FindOne();
+			if (result == null)
+				throw new ArgumentException("No entry under " + path + " matches " + search + ".");
+			return result.GetDirectoryEntry();
+		}
 	}
 
 	/// <summary>
@@ -853,6 +891,7 @@ namespace TalroRix.ADSI
 		public string ButtonText
 		{
 			get {return m_strButtonText;}
+			set {m_strButtonText = value;}
 		}
 
 		/// <summary>
@@ -916,6 +955,32 @@ namespace TalroRix.ADSI
 		public DirectoryEntry Entry
 		{
 			get {return m_Entry;}
+		}
+
+		/// <summary>
+		/// Creates the entry EntryName of class ClassName under Path, with the properties that
+		/// hold a value
+		/// </summary>
+		protected override void RunBlock()
+		{
+			m_status = "No Errors";
+			try
+			{
+				DirectoryEntry entry = new DirectoryEntry(m_strPath).Children.Add(m_strEntryName, m_strClassName);
+				// Mono's Children.Add does not send the class, so it is added when missing.
+				if (!entry.Properties["objectClass"].Contains(m_strClassName))
+					entry.Properties["objectClass"].Add(m_strClassName);
+				foreach (PropertyStruct property in m_PropertyArray)
+					if (property.Value != null && property.Value.ToString() != "")
+						entry.Properties[property.Name].Add(property.Value);
+				entry.CommitChanges();
+				m_Entry = entry;
+			}
+			catch (Exception ex)
+			{
+				m_status = ex.Message;
+				ReportError(ex);
+			}
 		}
                                           
 
