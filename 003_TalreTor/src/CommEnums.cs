@@ -23,7 +23,8 @@ namespace TalreTor
 		Four,
 		Five,
 		Six,
-		Seven
+		Seven,
+		Databit8 = Eight
 	}
 
 	public enum FlowControlValues
@@ -45,14 +46,16 @@ namespace TalreTor
 	public enum ResponseFormatValues
 	{
 		String,
-		ByteArray
+		ByteArray,
+		Strings = String
 	}
 
 	public enum StopBitsValues
 	{
 		One,
 		OneAndAHalf,
-		Two
+		Two,
+		OneStopBit = One
 	}
 
 	public enum TerminatorTypeValues
@@ -62,6 +65,7 @@ namespace TalreTor
 		LF,
 		CRLF,
 		NULL,
-		FormFeed
+		FormFeed,
+		ETX
 	}
 }

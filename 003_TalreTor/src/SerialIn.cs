@@ -13,10 +13,10 @@ namespace TalreTor{
 		/// The enum's integer value indexes these tables, so these orders must match the enum and
 		/// the dialog lists. For example, enum value 0 picks 9600 baud and 8 data bits.
 		/// </summary>
-		int[] BaudLookUp = new int[]{9600,1200,2400,4800,19200,38400,57600,115200};
-		byte[] WordSizeLookUp = new byte[]{8,4,5,6,7};
-		byte[] ParityLookUp = new byte[]{0,1,2,3,4};
-		byte[] StopBitsLookUp = new byte[]{0,1,2};
+		internal static int[] BaudLookUp = new int[]{9600,1200,2400,4800,19200,38400,57600,115200};
+		internal static byte[] WordSizeLookUp = new byte[]{8,4,5,6,7};
+		internal static byte[] ParityLookUp = new byte[]{0,1,2,3,4};
+		internal static byte[] StopBitsLookUp = new byte[]{0,1,2};
 		private System.Timers.Timer m_readTimer;
 		private bool m_bDoneReading;
 		Int16 m_CommPort=1;
@@ -257,10 +257,10 @@ namespace TalreTor{
 										m_bDoneReading=true;
 									}
 								}
-								else if(m_TerminatorType==TerminatorTypeValues.CR)
+								else if(m_TerminatorType==TerminatorTypeValues.CR || m_TerminatorType==TerminatorTypeValues.ETX)
 								{
 									//Trim Off Last 1 chars
-									if(m_CurrentBytes[m_CurrentBytes.Length-1]==13)
+									if(m_CurrentBytes[m_CurrentBytes.Length-1]==(m_TerminatorType==TerminatorTypeValues.CR ? 13 : 3))
 									{
 										AmountRead-=1;
 										m_CurrentBytes=TrimBytes(m_CurrentBytes,1);
