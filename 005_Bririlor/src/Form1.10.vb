@@ -276,7 +276,7 @@ Partial Public Class Form1
         ' Must be reset before Print so the first page of this job gets the header.
         yazmi = 0
         Try
-            streamToPrint = New StreamReader("C:\data_talnoro\anlik\" & ComboBox1.Text & ".txt")
+            streamToPrint = New StreamReader("c:\data_talnoro\anlik\" & ComboBox1.Text & ".txt")
             Try
                 printFont = New Font("Arial", 8)
                 Dim pd As New PrintDocument()
