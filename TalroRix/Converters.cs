@@ -44,13 +44,8 @@ namespace TalroRix
 	/// <summary>
 	/// Edits a numeric search value as text: the text must be a number.
 	/// </summary>
-	public class NumericInputConverter : TypeConverter
+	public class NumericInputConverter : SimpleObjectConverter
 	{
-		public override bool CanConvertFrom(ITypeDescriptorContext context, Type sourceType)
-		{
-			return sourceType == typeof(string) || base.CanConvertFrom(context, sourceType);
-		}
-
 		public override object ConvertFrom(ITypeDescriptorContext context, CultureInfo culture, object value)
 		{
 			string text = value as string;

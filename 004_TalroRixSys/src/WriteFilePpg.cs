@@ -350,65 +350,26 @@ namespace TalroRix.Sys
 			set {chkWarnOnOverwrite.Checked = value;}
 		}
 
+		/// <summary>
+		/// The delimiters of cmbDelimiter's items, in their order, as in ReadFilePpg.
+		/// </summary>
+		private static readonly string[] s_delimiters = new string[]{"", "\t", " ", ",", ";", ":", "/", "\\"};
+
 		public string Delimiter
 		{
 			get
 			{
-				// The indices follow the order of items in cmbDelimiter, as in ReadFilePpg.
-				switch(cmbDelimiter.SelectedIndex)
-				{
-					case 0:
-						return "";
-					case 1:
-						return "\t";
-					case 2:
-						return " ";
-					case 3:
-						return ",";
-					case 4:
-						return ";";
-					case 5:
-						return ":";
-					case 6:
-						return "/";
-					case 7:
-						return "\\";
-					// A delimiter typed into the combo box is returned as typed.
-					default:
-						return cmbDelimiter.Text;
-				}
+				// A delimiter typed into the combo box is returned as typed.
+				return cmbDelimiter.SelectedIndex >= 0 ? s_delimiters[cmbDelimiter.SelectedIndex] : cmbDelimiter.Text;
 			}
 			set 
 			{
-				switch(value)
-				{
-					case "":
-						cmbDelimiter.SelectedIndex = 0;
-						return;
-					case "\t":
-						cmbDelimiter.SelectedIndex = 1;
-						return;
-					case " ":
-						cmbDelimiter.SelectedIndex = 2;
-						return;
-					case ",":
-						cmbDelimiter.SelectedIndex = 3;
-						return;
-					case ";":
-						cmbDelimiter.SelectedIndex = 4;
-						return;
-					case ":":
-						cmbDelimiter.SelectedIndex = 5;
-						return;
-					case "/":
-						cmbDelimiter.SelectedIndex = 6;
-						return;
-					case "\\":
-						cmbDelimiter.SelectedIndex = 7;
-						return;
-				}
-				// Any delimiter not in the list is shown as free text.
-				cmbDelimiter.Text = value;
+				int index = Array.IndexOf(s_delimiters, value);
+				if (index >= 0)
+					cmbDelimiter.SelectedIndex = index;
+				else
+					// Any delimiter not in the list is shown as free text.
+					cmbDelimiter.Text = value;
 			}
 		}
 		#endregion
