@@ -69,7 +69,7 @@ namespace TalroRix
 				{
 					File.AppendAllText(m_strFileName, System.DateTime.Now.ToString() + " " + m_strLastError + Environment.NewLine);
 				}
-				catch (IOException)
+				catch (Exception)
 				{
 				}
 			}

@@ -970,9 +970,11 @@ namespace TalroRix.ADSI
 				// Mono's Children.Add does not send the class, so it is added when missing.
 				if (!entry.Properties["objectClass"].Contains(m_strClassName))
 					entry.Properties["objectClass"].Add(m_strClassName);
+				// Mono's DirectoryServices sends only strings and bytes, so a number goes as its text.
 				foreach (PropertyStruct property in m_PropertyArray)
 					if (property.Value != null && property.Value.ToString() != "")
-						entry.Properties[property.Name].Add(property.Value);
+						entry.Properties[property.Name].Add(property.Value is string || property.Value is byte[]
+							? property.Value : System.Convert.ToString(property.Value, System.Globalization.CultureInfo.InvariantCulture));
 				entry.CommitChanges();
 				m_Entry = entry;
 			}

@@ -54,20 +54,22 @@ namespace TalroRix.ADSI
 			m_status = "No Errors";
 			try
 			{
+				// Mono's DirectoryServices sends only strings and bytes, so a number goes as its text.
+				object value = m_Value is string || m_Value is byte[] ? m_Value : System.Convert.ToString(m_Value, System.Globalization.CultureInfo.InvariantCulture);
 				// Overwrite replaces only the first value of the property. Add appends Value to
 				// the values already there.
 				if(this.m_OverwriteOrAdd == WriteType.Overwrite)
 				{
 					// This line assumes the property already holds at least one value, since it
 					// assigns to index 0.
-					this.m_Entry.Properties[this.m_strProperty][0] = this.m_Value;
+					this.m_Entry.Properties[this.m_strProperty][0] = value;
 					// Changes are held locally until CommitChanges sends them to the directory.
 					// Each run commits straight away.
 					this.m_Entry.CommitChanges();
 				}
 				else //This must be an Add
 				{
-					this.m_Entry.Properties[this.m_strProperty].Add(m_Value);
+					this.m_Entry.Properties[this.m_strProperty].Add(value);
 					this.m_Entry.CommitChanges();
 				}
 

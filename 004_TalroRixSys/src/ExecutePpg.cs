@@ -29,6 +29,9 @@ namespace TalroRix.Sys
 			// Required for Windows Form Designer support
 			//
 			InitializeComponent();
+			// Mono's NumericUpDown drops the first edit typed over a Value that never changed, so each changes once.
+			numWaitTime.Value++;
+			numWaitTime.Value--;
 		}
 
 		/// <summary>

@@ -275,7 +275,9 @@ namespace TalroRix.Sys
         protected override void RunBlock()
 		{
 			// Watching starts only if the last Path assignment succeeded; otherwise the stored
-			// exception is reported and nothing is watched.
+			// exception is reported and nothing is watched. Mono takes Path and Filter only when
+			// watching starts, so watching stops first.
+			fileSystemWatcher1.EnableRaisingEvents = false;
 			if (!m_pathExceptionNotification.Flag)
 			{
                 fileSystemWatcher1.EnableRaisingEvents = true;

@@ -29,6 +29,11 @@ namespace TalroRix.Sys
 			// Required for Windows Form Designer support
 			//
 			InitializeComponent();
+			// Mono's NumericUpDown drops the first edit typed over a Value that never changed, so each changes once.
+			numLineCount.Value++;
+			numLineCount.Value--;
+			numLinesToRead.Value++;
+			numLinesToRead.Value--;
 		}
 
 		protected override void Dispose( bool disposing )

@@ -36,6 +36,11 @@ namespace TalroRix.Sys
 			// Required for Windows Form Designer support
 			//
 			InitializeComponent();
+			// Mono's NumericUpDown drops the first edit typed over a Value that never changed, so each changes once.
+			numPrecision.Value++;
+			numPrecision.Value--;
+			numMaxLinesPerFile.Value++;
+			numMaxLinesPerFile.Value--;
 		}
 
 		/// <summary>

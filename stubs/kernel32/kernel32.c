@@ -129,6 +129,7 @@ int SetCommState(int h, DCB *dcb)
 		cfsetispeed(&t, sp);
 		cfsetospeed(&t, sp);
 		t.c_cflag &= ~(CSIZE | PARENB | PARODD | CMSPAR | CSTOPB | CRTSCTS);
+		t.c_iflag &= ~(IXON | IXOFF);
 		t.c_cflag |= sizes[dcb->ByteSize - 5] | CLOCAL | CREAD;
 		if (dcb->Parity) t.c_cflag |= PARENB;
 		if (dcb->Parity == 1 || dcb->Parity == 3) t.c_cflag |= PARODD;

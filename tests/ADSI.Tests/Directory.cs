@@ -59,6 +59,10 @@ namespace TalroRix.ADSI.Tests
 
 		public void Dispose()
 		{
+			// The finalizer closes the LDAP connections left open; under Mono one closed while slapd
+			// exits can kill the test host, so they are closed before slapd stops.
+			GC.Collect();
+			GC.WaitForPendingFinalizers();
 			if (m_strScript != null)
 				Script("stop");
 		}

@@ -235,6 +235,10 @@ namespace TalroRix.ADSI.Tests
 				write.Value = "+1 555 0100";
 				write.Operate();
 				Assert.Equal(2, d.Entry("cn=Bob Baker,ou=People").Properties["telephoneNumber"].Count);
+				// A number, as a wired NumericText sends it, goes as its text.
+				write.Value = 17.5;
+				write.Operate();
+				Assert.Contains("17.5", d.Entry("cn=Bob Baker,ou=People").Properties["telephoneNumber"].Cast<object>());
 			}
 		}
 

@@ -191,9 +191,16 @@ namespace Sys.Tests
 			Process.Start("/bin/mv", form.In("a.txt") + " " + form.In("b.txt")).WaitForExit();
 			Assert.Equal(new object[] { form.In("b.txt"), "Renamed" }, form.ProbeWatch.Settled());
 			Assert.Equal(form.In("a.txt"), form.Watcher1.OldFileName);
+			// A Filter that arrives while watching takes effect.
+			form.Watcher1.Filter = "*.dat";
+			form.Watcher1.Operate();
+			File.WriteAllText(form.In("g.txt"), "x");
+			Assert.False(form.ProbeWatch.WaitFor(1, 2000));
+			File.WriteAllText(form.In("g.dat"), "x");
+			Assert.Equal(form.In("g.dat"), form.ProbeWatch.Settled()[0]);
 
 			form.Watcher1.Break = true;
-			File.WriteAllText(form.In("c.txt"), "x");
+			File.WriteAllText(form.In("c.dat"), "x");
 			Assert.False(form.ProbeWatch.WaitFor(1, 3000));
 		}
 

@@ -115,6 +115,10 @@ namespace TalroRix.Tests
 
 			Assert.Contains("GetElement1", form.ErrorCatcher1.LastError);
 			Assert.Contains(form.ErrorCatcher1.LastError, System.IO.File.ReadAllText(log));
+			// A log that can't be written (a folder) still leaves the program going, the error counted once.
+			form.ErrorCatcher1.FileName = System.IO.Path.GetTempPath();
+			form.GetElement1.Operate();
+			Assert.StartsWith("2: GetElement1", form.ErrorCatcher1.LastError);
 			form.GetElement1.AllowThrowExceptions = true;
 			Assert.Throws<IndexOutOfRangeException>(() => form.GetElement1.Operate());
 		}
