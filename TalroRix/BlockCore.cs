@@ -89,12 +89,14 @@ namespace TalroRix
 							install = sweRegKey.OpenSubKey(
 								@"SoftWARE\TalroRix Technology\TalroRix for Visual Studio.Net");
 							m_strHelpFile = install.GetValue("Path").ToString() + "TalroRix.chm";
+							install.Close();
 						}
 						catch
 						{
 							Microsoft.Win32.RegistryKey component =
 								sweRegKey.OpenSubKey(@"SoftWARE\TalroRix Technology\TalroRix Component Suite");
 							m_strHelpFile = component.GetValue("Path").ToString() + "Components.chm";
+							component.Close();
 						}
 					}
 					Form frm = new Form();
@@ -430,11 +432,17 @@ namespace TalroRix
 		{
 			if (ValidateGroup != null)
 			{
-				// The flag blocks SetPropertyValid from re-entering while handlers run; if a handler
-				// throws, the flag is not cleared.
+				// The flag blocks SetPropertyValid from re-entering while handlers run; it is cleared
+				// even if a handler throws.
 				m_bBusyValidating = true;
-				ValidateGroup(m_owner, new ValidateGroupEventArgs(nGroupNumber, bValid));
-				m_bBusyValidating = false;
+				try
+				{
+					ValidateGroup(m_owner, new ValidateGroupEventArgs(nGroupNumber, bValid));
+				}
+				finally
+				{
+					m_bBusyValidating = false;
+				}
 			}
 		}
 

@@ -47,6 +47,7 @@ namespace TalroRix.ADSI
                     fc.PropertyArray = ppg.PropertyArray;
                     fc.ButtonText = ppg.ButtonText;
                 }
+                ppg.Dispose();
                 // True is returned whether or not OK was pressed, so the result marks a handled
                 // CreateEntry, not an accepted edit.
                 return true;

@@ -219,14 +219,14 @@ namespace TalroRix.ADSI
                 {
                     // see if the field already exists in the string
                     int index, end;
-                    // The match is plain text, not on term bounds, so a field name found inside
-                    // another name or inside a value counts as a hit.
-                    index = retVal.IndexOf(field);
+                    // The whole term start "(field=" is matched, so a field name found inside
+                    // another name or inside a value is no hit.
+                    index = retVal.IndexOf("(" + field + "=");
                     if (index != -1) //field already in string, replace the value
                     {
-                        // Skips the field name and the '=' that follows; for "(cn=bob)" with field
+                        // Skips the '(', the field name and the '='; for "(cn=bob)" with field
                         // "cn" the value begins at index 4.
-                        index += field.Length + 1; //left pointer where value begins
+                        index += field.Length + 2; //left pointer where value begins
                         end = retVal.IndexOf(")",index); //find the end of the value
                         if (end != -1) //remove current value
                         {

@@ -176,12 +176,14 @@ namespace TalroRix.ADSI
                             install = sweRegKey.OpenSubKey(
                                 @"SoftWARE\TalroRix Technology\TalroRix for Visual Studio.Net");
                             m_strHelpFile = install.GetValue("Path").ToString() + "TalroRix.chm";
+                            install.Close();
                         }
                         catch
                         {
                             Microsoft.Win32.RegistryKey component = 
                                 sweRegKey.OpenSubKey(@"SoftWARE\TalroRix Technology\TalroRix Component Suite");
                             m_strHelpFile = component.GetValue("Path").ToString() + "Components.chm";
+                            component.Close();
                         }
                     }
                     // A fresh Form serves only as the parent window for the help viewer.
@@ -676,11 +678,17 @@ namespace TalroRix.ADSI
                 ValidateGroupEventArgs e = new ValidateGroupEventArgs(nGroupNumber, bValid);
                 if (e != null)
                 {
-                    // The flag blocks setPropertyValid from re-entering while handlers run; if a
-                    // handler throws, the flag is not cleared.
+                    // The flag blocks setPropertyValid from re-entering while handlers run; it is
+                    // cleared even if a handler throws.
                     m_bBusyValidating = true;
-                    ValidateGroup(this, e);
-                    m_bBusyValidating = false;
+                    try
+                    {
+                        ValidateGroup(this, e);
+                    }
+                    finally
+                    {
+                        m_bBusyValidating = false;
+                    }
                 }
             }
         }

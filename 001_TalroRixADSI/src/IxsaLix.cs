@@ -433,7 +433,7 @@ namespace TalroRix.ADSI
 		{
 			CheckLicense();
 			//Help
-			m_strHelpUrl = @"Controls\GUI\Horizontal_scrollbar_control.htm";
+			m_strHelpUrl = @"Controls\ADSI\Copy_Entry_component.htm";
 
 			this.AddPin("ParentEntry", PinType.String, PinGroup.None);
 			this.AddPin("Entry", PinType.String, PinGroup.None);
@@ -618,15 +618,14 @@ namespace TalroRix.ADSI
 			}
 			else
 			{
-				// Only the first occurrence of the field name is located, and the old value is
-				// assumed to run from just past the "=" up to the next ")". With "(cn=old)", field
-				// "cn" and val "new", n becomes 4, x becomes 7 and the result is "(cn=new)".
-				int n = newString.IndexOf(field);
+				// Only the first term "(field=" is located, and the old value is assumed to run
+				// from just past the "=" up to the next ")". With "(cn=old)", field "cn" and val
+				// "new", n becomes 4, x becomes 7 and the result is "(cn=new)".
+				int n = newString.IndexOf("(" + field + "=");
 				if (n != -1)
 				{
-					// Skips the field name plus one character, which is taken to be the "=" that
-					// follows it.
-					n = n + field.Length + 1;
+					// Skips the "(", the field name and the "=" that follows it.
+					n = n + field.Length + 2;
 					int x = newString.IndexOf(")", n);
 					if (x != -1)
 					{
@@ -1071,6 +1070,7 @@ namespace TalroRix.ADSI
 			{
 				m_PropertyArray = page.PropertyArray;
 			}
+			page.Dispose();
 		}
 
 		#endregion

@@ -220,6 +220,34 @@ namespace TalroRix.ADSI.Tests
 		}
 
 		[Fact]
+		public void AFieldNamedOnlyInsideAnotherTermGetsATermOfItsOwn()
+		{
+			using (DirectoryForm form = new DirectoryForm().Start())
+			{
+				// "dc" stands in the filter only inside the value "dcObject".
+				ADSISearch search = form.ADSISearch1;
+				search.Path = d.Base;
+				search.SearchString = "(objectClass=dcObject)";
+				search.SearchField = "dc";
+				search.SearchValue = "example";
+				search.Operate();
+				Assert.Equal("(&(dc=example)(objectClass=dcObject))", search.SearchString);
+				Assert.Equal(1, search.Count);
+
+				CopyEntry copy = form.CopyEntry1;
+				copy.Path = d.At("ou=People");
+				copy.SearchField = "sn";
+				copy.SearchValue = "Clark";
+				copy.ParentPath = d.Base;
+				copy.ParentSearchString = "(objectClass=dcObject)";
+				copy.ParentSearchField = "dc";
+				copy.ParentSearchValue = "example";
+				copy.Operate();
+				Assert.Equal("Clark", d.Entry("cn=Carol Clark").Properties["sn"][0]);
+			}
+		}
+
+		[Fact]
 		public void WriteEntryOverwritesTheFirstValueOrAddsOne()
 		{
 			using (DirectoryForm form = new DirectoryForm().Start())
