@@ -65,15 +65,15 @@ namespace TalroRix.Arrays
 						}
 						else if(typArray.IsArray)
 						{							
-							// A multi-dimensional array is still stored before the rank check
-							// flags it; RunBlock skips the join only because the error flag is
-							// set.
+							// A multi-dimensional array is flagged and not kept, so a later run
+							// reports the input missing instead of trying to join it.
 							m_InputArray1 = value as Array;
 							
 							if(m_InputArray1.Rank != 1)
 							{
 								m_exceptionNotification.Exception = new TalroRixException("Array1 property does not contain a one dimensional array.",ControlName,"InputArray1");
 								BadProperty = true;
+								m_InputArray1 = null;
 							}
 						}
 					}
@@ -119,6 +119,7 @@ namespace TalroRix.Arrays
 							{
 								m_exceptionNotification.Exception = new TalroRixException("Array2 property does not contain a one dimensional array.",ControlName,"InputArray2");
 								BadProperty = true;
+								m_InputArray2 = null;
 							}
 						}
 					}
@@ -151,8 +152,13 @@ namespace TalroRix.Arrays
 			Array tempArray1 = m_InputArray1;
 			Array tempArray2 = m_InputArray2;
  
-			// Both inputs must be set before a run without an error flag; the result is typed as
-			// an object array regardless of the input element types.
+			// An input that holds no array is reported unless an earlier error is pending; the
+			// result is typed as an object array regardless of the input element types.
+			if(!m_exceptionNotification.Flag && tempArray1 == null)
+				m_exceptionNotification.Exception = new TalroRixException("Array1 property does not contain an array.",ControlName,"InputArray1");
+			if(!m_exceptionNotification.Flag && tempArray2 == null)
+				m_exceptionNotification.Exception = new TalroRixException("Array2 property does not contain an array.",ControlName,"InputArray2");
+
 			if(!m_exceptionNotification.Flag)
 			{		
 				arrayLength1 = tempArray1.Length;

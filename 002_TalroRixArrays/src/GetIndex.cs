@@ -72,7 +72,8 @@ namespace TalroRix.Arrays
 			
 			if(!m_exceptionNotification.Flag)
 			{
-				// Only the first dimension is searched, and GetValue(i) is called with one index.
+				// Only the first dimension is searched, and GetValue(i) is called with one index; on a
+				// two-dimensional array that read fails, and the error is reported.
 				int rows = m_InputArray.GetLength(0);	
 
 				try
@@ -84,11 +85,14 @@ namespace TalroRix.Arrays
 
 						for(int i = m_StartIndex;i < rows; i++)
 						{
-							object test;
+							object test = m_InputArray.GetValue(i);
+							// A null element matches no search value and is skipped.
+							if(test == null)
+								continue;
 							// The search value is converted to each element's type before
 							// comparing, so a numeric search value can match a string or another
 							// numeric type.
-							typeSearch = (test = m_InputArray.GetValue(i)).GetType();
+							typeSearch = test.GetType();
 
 							try
 							{
@@ -121,7 +125,7 @@ namespace TalroRix.Arrays
 				}
 				catch(Exception ex)
 				{
-
+					m_exceptionNotification.Exception = ex;
 				}
 			}
 
@@ -235,7 +239,7 @@ namespace TalroRix.Arrays
 				if(!BadProperty)
 					m_exceptionNotification.Clear();
 
-				if(value != m_SearchValue)
+				if(!object.Equals(value, m_SearchValue))
 					m_StartIndex = m_saveIndex;
 
 				if(value != null)

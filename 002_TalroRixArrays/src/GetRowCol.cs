@@ -137,7 +137,7 @@ namespace TalroRix.Arrays
 				{
 					m_exceptionNotification.Clear();
 				}					
-				if (value != m_SearchValue)
+				if (!object.Equals(value, m_SearchValue))
 				{
 					m_startRow = m_saveRow;
 					m_startCol = m_saveCol;
@@ -229,6 +229,9 @@ namespace TalroRix.Arrays
 						for (int i=innerLoopStart; i<rowlength; i++)
 						{
 							object inputValue = (object)m_InputArray.GetValue(j, i);
+							// A null element matches no search value and is skipped.
+							if (inputValue == null)
+								continue;
 							t = inputValue.GetType();
 							try
 							{
@@ -268,6 +271,8 @@ namespace TalroRix.Arrays
 					for (int i=m_startRow; i<rowlength; i++)
 					{
 						object inputValue = (object)m_InputArray.GetValue(i);
+						if (inputValue == null)
+							continue;
 						t = inputValue.GetType();
 						try
 						{

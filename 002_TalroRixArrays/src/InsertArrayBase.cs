@@ -47,7 +47,7 @@ namespace TalroRix.Arrays
 			set 
 			{
 				// A non-array value is wrapped as a one-element row, and null becomes a single row
-				// holding one null element.
+				// holding one null element; an array of more than two dimensions is not merged.
 				if(value != null)
 				{
 					Type typArray = value.GetType();
@@ -56,10 +56,12 @@ namespace TalroRix.Arrays
 					{	
 						m_InputArray = value as Array;
 					}
-					else if(!typArray.GetType().IsArray)
+					else if(!typArray.IsArray)
 					{							
 						m_InputArray = new Object[1]{value};
 					}	
+					else
+						m_InputArray = null;
 				}
 				else 
 				{

@@ -164,7 +164,7 @@ namespace TalroRix.Arrays
 
 					Array.Copy((Array)value, m_Array, ((Array)value).Length);
 				}
-				if (value == null)
+				else
 				{	
 					m_Array = null;
 				}

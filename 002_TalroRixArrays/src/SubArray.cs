@@ -125,7 +125,8 @@ namespace TalroRix.Arrays
 		{
 			m_status = "No Errors";
 
-			int m = 0, n = 0;
+			// A one-dimensional array counts as one row, so only ArrayNumber 0 passes for it.
+			int m = 1, n = 0;
 			Array innerarray = m_InputArray;
 
 			if (innerarray == null)
@@ -158,7 +159,7 @@ namespace TalroRix.Arrays
 					{
 						m_operateException.Exception = new TalroRixException("StartIndex must be less than EndIndex.", ControlName);		
 					}
-					else if (m_ArrayNumber < 0 || m_ArrayNumber > m)
+					else if (m_ArrayNumber < 0 || m_ArrayNumber >= m)
 					{
 						m_operateException.Exception = new TalroRixException("Value out of range.", ControlName,"ArrayNumber");		
 					}

@@ -386,6 +386,60 @@ namespace TalroRix.Arrays.Tests
 			Assert.Equal("1: B2: Index was outside the bounds of the Array.", ErrorOf(new UnpackArray(), b => { b.InputArray = Grid(); b.ArrayNumber = 2; }));
 			Assert.Equal("1: B2: Array1 property does not contain a one dimensional array.", ErrorOf(new ConcatArray(), b => { b.InputArray1 = Grid(); b.InputArray2 = row; }));
 			Assert.Equal("1: B2: Array2 property does not contain an array.", ErrorOf(new ConcatArray(), b => { b.InputArray1 = row; b.InputArray2 = 5; }));
+			Assert.Equal("1: B2: Array1 property does not contain an array.", ErrorOf(new ConcatArray(), b => b.InputArray2 = row));
+			// GetIndex reads one dimension; the runtime words this one.
+			Assert.StartsWith("1: B2: Only", ErrorOf(new GetIndex(), b => { b.InputArray = Grid(); b.SearchValue = 3; }));
+
+			// A 2-D input once refused is not joined when the other input comes later.
+			ConcatArray concat = new ConcatArray();
+			Rig rig = RunGated(concat, b => b.InputArray1 = Grid());
+			concat.InputArray2 = row;
+			((AppendArray)rig.B1).Operate();
+			Assert.Equal("2: B2: Array1 property does not contain an array.", rig.Errors.LastError);
+		}
+
+		[Fact]
+		public void SearchesSkipNullElements()
+		{
+			object[] row = { 3, null, 5 };
+			GetIndex index = new GetIndex();
+			RunGated(index, b => { b.InputArray = row; b.SearchValue = 5; });
+			Assert.Equal(2, index.Index);
+
+			GetRowCol rowCol = new GetRowCol();
+			RunGated(rowCol, b => { b.InputArray = row; b.SearchValue = 5; });
+			Assert.Equal("2,0", rowCol.Row + "," + rowCol.Column);
+
+			AppendArray source = new AppendArray();
+			source.ClearOnOutput = false;
+			GetRowCol grid = new GetRowCol();
+			grid.SearchValue = 5;
+			new Rig(source, grid).Join("B1.OutputArray", "DataReady", "B2.InputArray").Gate("B1", "B2").Start();
+			Feed(source, new double[] { 1 });
+			Feed(source, new double[] { 2, 5 });
+			// The default fill is null: [[1,null],[2,5]], read as [Column, Row].
+			Assert.Equal("1,1", grid.Row + "," + grid.Column);
+		}
+
+		[Fact]
+		public void SearchesStepOnWhenTheSameValueIsSetEachRun()
+		{
+			AppendArray go = new AppendArray();
+			GetIndex index = new GetIndex();
+			GetRowCol rowCol = new GetRowCol();
+			new Rig(go, index, rowCol).Gate("B1", "B2").Gate("B1", "B3").Start();
+			index.InputArray = rowCol.InputArray = new double[] { 3, 1, 4, 1, 5 };
+			var indexes = Record(index, "DataReady", () => index.Index.ToString());
+			var rows = Record(rowCol, "DataReady", () => rowCol.Row.ToString());
+
+			for (int i = 0; i < 3; i++)
+			{
+				index.SearchValue = rowCol.SearchValue = 1;
+				go.Operate();
+			}
+
+			Assert.Equal(new[] { "1", "3" }, indexes);
+			Assert.Equal(new[] { "1", "3" }, rows);
 		}
 
 		private static double[,] Grid()
