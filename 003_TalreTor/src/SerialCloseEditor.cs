@@ -13,8 +13,9 @@ namespace TalreTor
 		/// Changes CommPort only when the dialog returns OK; any exception gives false.
 		/// </summary>
 		public override bool EditComponent(ITypeDescriptorContext context, object comp) {
+			SerialCloseProp frm = null;
 			try{
-                SerialCloseProp frm = new SerialCloseProp();		
+                frm = new SerialCloseProp();		
 				SerialClose Instrument=comp as SerialClose;
 				// The up-down is limited to 1–32, so a CommPort outside that range throws here.
 				frm.numericUpDown1.Value=Instrument.CommPort;
@@ -25,6 +26,7 @@ namespace TalreTor
 				}
 			}
 			catch{ return false; }
+			finally{ if(frm!=null) frm.Dispose(); }
 			return true;
 		}
 	}

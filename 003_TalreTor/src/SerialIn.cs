@@ -125,7 +125,12 @@ namespace TalreTor{
 			}
 			set
 			{
-				if(value!=null)
+				// Null clears the bytes, so a run that reads nothing leaves no bytes of an earlier run.
+				if(value==null)
+				{
+					m_ByteArray=null;
+				}
+				else
 				{
 					if(value is String)
 					{
@@ -271,6 +276,9 @@ namespace TalreTor{
 						}
 						
 					}
+					// Stopped here so a timer left running by a read that ended early cannot end
+					// the next read.
+					m_readTimer.Stop();
 					if(m_ResponseFormat==ResponseFormatValues.String)
 					{
 						// This checks the count, not m_CurrentBytes, because an empty line leaves

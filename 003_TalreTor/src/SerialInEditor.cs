@@ -10,13 +10,15 @@ namespace TalreTor
 		{
 		}
 		/// <summary>
-		/// Copies the block's settings into the dialog and writes them back only on OK. Each combo
+		/// Copies the block's settings into the dialog and writes them back only on OK, and only when
+		/// the timeout and length texts are numbers; otherwise it says so and changes nothing. Each combo
 		/// index is cast straight to its enum, so the item order in each list must match the enum
 		/// order.
 		/// </summary>
 		public override bool EditComponent(ITypeDescriptorContext context, object comp) {
+			SerialInProp frm = null;
 			try{
-				SerialInProp frm = new SerialInProp();		
+				frm = new SerialInProp();		
 				SerialIn Instrument=comp as SerialIn;
 
 				frm.comboBox1.SelectedIndex=(int)Instrument.BaudRate;
@@ -43,12 +45,17 @@ namespace TalreTor
 				frm.ShowDialog();
 				if(frm.DialogResult==DialogResult.OK)
 				{
+					// Both texts are checked before any setting is applied: Int16.Parse below throws
+					// on empty, non-numeric or out-of-range text, for example "40000".
+					Int16 intParsed;
+					if(!Int16.TryParse(frm.textBox3.Text,out intParsed) || !Int16.TryParse(frm.textBox4.Text,out intParsed))
+					{
+						MessageBox.Show("ReadTimeOut and ResponseLength must be whole numbers from -32768 to 32767; no setting was changed.","SerialIn");
+						return false;
+					}
 					int TerminatorTypeIndex=frm.comboBox6.SelectedIndex;
 					Instrument.TerminatorType=(TerminatorTypeValues)TerminatorTypeIndex;				
 					Instrument.CommPort=(int)frm.numericUpDown1.Value;
-					// Int16.Parse throws on empty, non-numeric or out-of-range text, for example
-					// "40000". TerminatorType and CommPort are already applied by then, and the
-					// later settings are not.
 					Instrument.ReadTimeOut=Int16.Parse(frm.textBox3.Text);
 					// Because this is parsed as Int16, the largest length that can be entered is
 					// 32767.
@@ -76,6 +83,7 @@ namespace TalreTor
 				}
 			}
 			catch { return false; }
+			finally { if(frm!=null) frm.Dispose(); }
 			return true;
 		}
 	}

@@ -164,7 +164,8 @@ namespace TalreTor
 			
 
 			//Create the Port//
-			hComm = CreateFile("COM" + PortNum, 
+			// The device namespace prefix opens every port; the plain name reaches only COM1 to COM9.
+			hComm = CreateFile("\\\\.\\COM" + PortNum, 
 				GENERIC_READ | GENERIC_WRITE, 0, 0, OPEN_EXISTING, 0, 0);
 			// CreateFile returns -1 on failure, so the handle is compared against
 			// INVALID_HANDLE_VALUE.
@@ -172,8 +173,8 @@ namespace TalreTor
 			{
 				throw new System.ApplicationException("The Comm Port Can Not Be Opened");
 			}
-			// Opened becomes true before the state is applied, so it stays true if SetCommState
-			// later throws while hComm still holds the handle.
+			// Opened becomes true before the state is applied; a rejected state closes the port
+			// again before Open throws.
 			Opened = true;
 			//'Get the port's current state//
 			GetCommTimeouts(hComm, ref CommTimeouts);
@@ -231,6 +232,7 @@ namespace TalreTor
 			if (!SetCommState(hComm, ref dcb))
 			{
 				GetLastError();
+				Close();
 				throw new System.ApplicationException("The Comm Port Can Not Be Opened");
 			}
 			//Verify that the commstate is correct//

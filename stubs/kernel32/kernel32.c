@@ -1,6 +1,7 @@
 /* Stand-in for the Windows kernel32 calls that TalreTor's Win32Comm and TalroRix.Sys's Beeper P/Invoke (Linux, termios). */
 /*
- * Settings: TALRETOR_COMn names the device path that CreateFile("COMn") opens;
+ * Settings: TALRETOR_COMn names the device path that CreateFile("\\.\COMn") opens, and
+ * CreateFile("COMn") too where n is one digit, as on Windows;
  * TALROR_BEEP_LOG names a file to which Beep appends "frequency duration" lines.
  * Handles are the file descriptors; BOOL is a 4-byte int as the marshaller expects.
  */
@@ -62,6 +63,7 @@ int CreateFile(const char *name, unsigned int access, int share, int security,
 	struct termios t;
 
 	if (p && strncmp(p, "\\\\.\\", 4) == 0) p += 4;
+	else if (p && strlen(p) > 4) p = "";	/* a plain name is a port only for COM1-COM9 */
 	if (!p || strncasecmp(p, "COM", 3) != 0 || !p[3] || strspn(p + 3, "0123456789") != strlen(p + 3)) {
 		last_error = ERROR_FILE_NOT_FOUND;
 		return -1;

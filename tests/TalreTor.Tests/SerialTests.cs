@@ -12,7 +12,7 @@ namespace TalreTor.Tests
 	/// <summary>
 	/// COM1: the device stand-in on a pseudo-terminal, answering from a replies file this fixture
 	/// writes; stopped by its process id. COM2: a FIFO, which gives back what is written to it, for
-	/// the terminator branches. COM3 has no setting: a port with no device.
+	/// the terminator branches; COM10 is the same FIFO. COM3 has no setting: a port with no device.
 	/// </summary>
 	public class Device : IDisposable
 	{
@@ -36,6 +36,7 @@ namespace TalreTor.Tests
 			Environment.SetEnvironmentVariable("TALRETOR_COM1", Path.Combine(m_dir, "com1"));
 			Environment.SetEnvironmentVariable("TALRETOR_COM2", Path.Combine(m_dir, "com2"));
 			Environment.SetEnvironmentVariable("TALRETOR_COM3", null);
+			Environment.SetEnvironmentVariable("TALRETOR_COM10", Path.Combine(m_dir, "com2"));
 		}
 
 		public void Dispose()
@@ -197,6 +198,28 @@ namespace TalreTor.Tests
 			Assert.Equal(5, form.SerialClose1.CommPort);
 		}
 
+		[Fact]
+		public void ABadTimeoutOnTheReadPageIsToldAndChangesNothing()
+		{
+			SerialForm form = new SerialForm(1);
+			string told = null;
+			EventHandler dismiss = delegate
+			{
+				Form box = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Text == "SerialIn" && f.Visible);
+				if (box != null && told == null)
+				{
+					told = box.Text;
+					box.Close();
+				}
+			};
+			Application.Idle += dismiss;
+			PressOk<SerialInProp>(form.SerialIn1, page => { page.numericUpDown1.Value = 4; page.textBox3.Text = ""; });
+			Application.Idle -= dismiss;
+			Assert.Equal("SerialIn", told);
+			Assert.Equal(1, form.SerialIn1.CommPort);
+			Assert.Equal(500, form.SerialIn1.ReadTimeOut);
+		}
+
 		/// <summary>
 		/// Opens the block's page; once it shows, sets values on it and presses OK.
 		/// </summary>
@@ -275,6 +298,18 @@ namespace TalreTor.Tests
 			form.SerialIn1.ResponseLength = 50;
 			form.Button1.PerformClick();
 			Assert.Equal(new[] { "1: SerialIn1: Nothing was read from port" }, form.Errors);
+		}
+
+		[Fact]
+		public void APortAboveNineCarriesTheChainAsCom1Does()
+		{
+			SerialForm form = new SerialForm(10);
+			form.SerialOut1.OutputString = "B1-5\x03";
+
+			form.Button1.PerformClick();
+
+			Assert.Equal("B1-5", form.TextBox1.Text);
+			Assert.Empty(form.Errors);
 		}
 
 		[Fact]
