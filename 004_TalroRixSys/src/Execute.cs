@@ -111,6 +111,8 @@ namespace TalroRix.Sys
 					{
 					}
 				}
+				// Frees the handle only; a process still running goes on.
+				process.Dispose();
 			}
 			catch(Exception e)
 			{

@@ -235,10 +235,11 @@ namespace TalroRix.Sys
 			set 
 			{
 				m_minInterval = value;
-				// Negative intervals are clamped to zero before reaching the timer.
+				// Negative intervals are clamped to zero; the timer takes at least 1 ms, since it
+				// rejects zero.
 				if (m_minInterval < 0)
 					m_minInterval = 0;
-				timer1.Interval = m_minInterval;
+				timer1.Interval = System.Math.Max(m_minInterval, 1);
 			}
 		}
 		#endregion

@@ -38,6 +38,7 @@ namespace TalroRix.Sys
 					((ReadFile)comp).LineCount		= ppg.LineCount;
 					((ReadFile)comp).LinesToRead	= ppg.LinesToRead;
 				}
+				ppg.Dispose();
 				return true;
 			}
 			if (comp is WriteFile)
@@ -69,6 +70,7 @@ namespace TalroRix.Sys
 					((WriteFile)comp).ReplaceExisting		= ppg.ReplaceExisting;
 					((WriteFile)comp).WarnOnOverwrite		= ppg.WarnOnOverwrite;
 				}
+				ppg.Dispose();
 				return true;
 			}
 			if (comp is Execute)
@@ -86,6 +88,7 @@ namespace TalroRix.Sys
 					((Execute)comp).Parameters			= ppg.Parameters;
 					((Execute)comp).WaitTime			= ppg.WaitTime;
 				}
+				ppg.Dispose();
 				return true;
 			}
 			// DateTime here is the block type in this namespace, not System.DateTime.
@@ -104,6 +107,7 @@ namespace TalroRix.Sys
 					((DateTime)comp).Format1			= ppg.Format1;
 					((DateTime)comp).Format2			= ppg.Format2;
 				}
+				ppg.Dispose();
 				return true;
 			}
 			// Any other component type is left untouched.

@@ -303,6 +303,18 @@ namespace Sys.Tests
 		}
 
 		[Fact]
+		public void FileSystemWatcherWithMinimumIntervalZeroStillReportsTheFile()
+		{
+			SysForm form = new SysForm();
+			form.Watcher1.MinimumInterval = 0;
+			form.Watcher1.Path = form.Dir;
+			form.Watcher1.Operate();
+			File.WriteAllText(form.In("z.txt"), "x");
+			Assert.Equal(form.In("z.txt"), form.ProbeWatch.Settled()[0]);
+			form.Watcher1.Break = true;
+		}
+
+		[Fact]
 		public void ExecuteAsynchronousReturnsAtOnceAndATimedWaitLeavesZero()
 		{
 			SysForm form = new SysForm();
