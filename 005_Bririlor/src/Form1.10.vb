@@ -261,11 +261,11 @@ Partial Public Class Form1
             ev.Graphics.DrawString(str_ayar(line), printFont, Brushes.Black, leftMargin, yPos, New StringFormat())
             count += 1
             ' When the page is full, the next line is not read, so it stays in the stream for the
-            ' next page. line still holds the last printed text, so HasMorePages is set to True.
+            ' next page. line still holds the last printed text, so Peek tells whether more follows.
             If count < linesPerPage Then line = streamToPrint.ReadLine()
         End While
 
-        If line <> Nothing Then
+        If line <> Nothing AndAlso streamToPrint.Peek() <> -1 Then
             ev.HasMorePages = True
         Else
             ev.HasMorePages = False

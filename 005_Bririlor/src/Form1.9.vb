@@ -54,6 +54,8 @@ Partial Public Class Form1
                             Exit Sub
                         End If
                     Loop
+                    ' A field that is empty or not a number also ends the tick there.
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolx = CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1))
 
                     ' Example: 21162 / 423.24 = 50. A raw 50000 gives about 118.1 and is capped to
@@ -105,6 +107,7 @@ Partial Public Class Form1
                     Loop
 
                     ifadexx = 0
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolx = CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1))
                     coolx = coolx / 423.24
 
@@ -144,6 +147,7 @@ Partial Public Class Form1
                     Loop
 
                     ifadexx = 0
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolx = CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1))
 
                     coolx = coolx / 423.24
@@ -184,6 +188,7 @@ Partial Public Class Form1
                     Loop
 
                     ifadexx = 0
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolx = CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1))
                     coolx = coolx / 423.24
 
@@ -224,6 +229,7 @@ Partial Public Class Form1
                     Loop
 
                     ifadexx = 0
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolx = CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1))
                     coolx = coolx / 423.24
 
@@ -264,6 +270,7 @@ Partial Public Class Form1
                     Loop
 
                     ifadexx = 0
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolx = CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1))
 
                     coolx = coolx / 423.24
@@ -305,6 +312,7 @@ Partial Public Class Form1
                     Loop
 
                     ifadexx = 0
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolx = CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1))
 
                     coolx = coolx / 423.24
@@ -337,6 +345,7 @@ Partial Public Class Form1
                     ' with no length takes the rest of the line. Assigning to Integer rounds the
                     ' result: 12031 gives (12031 - 10496) / 30.7 = 50. Only the top is capped, so
                     ' readings below 10496 give negative values.
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1)) Then Exit Sub
                     coolz = (CDbl(Mid(TextBox1.Text, prevIndex + 1)) - 10496) / 30.7
                     If coolz > 500 Then
                         coolz = 500
@@ -374,6 +383,7 @@ Partial Public Class Form1
                     Dim coolz As Integer
                     ' Example: 2607 gives (2607 - 1102) / 30.1 = 50, rounded to Integer and capped
                     ' at 500.
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolz = (CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) - 1102) / (30.1)
                     If coolz > 500 Then
                         coolz = 500
@@ -404,6 +414,7 @@ Partial Public Class Form1
                     Loop
                     Dim coolz As Integer
                     ' Example: 3096 gives (3096 - 926) / 43.39, about 50.01, stored as 50.
+                    If Not IsNumeric(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) Then Exit Sub
                     coolz = (CDbl(Mid(TextBox1.Text, prevIndex + 1, currIndex - prevIndex - 1)) - 926) / (43.39)
                     If coolz > 500 Then
                         coolz = 500
@@ -438,11 +449,12 @@ Partial Public Class Form1
         Dim nextxpoint As Integer
         Dim nextypoint As Integer
         Dim myPen As New Pen(Drawing.Color.Gray)
+        Dim myFont As New Font("arial", 10)
 
 
 
-        ev.Graphics.DrawString("Başlama: " & Label5.Text & "   Bitiş: " & Label6.Text, New Font("arial", 10), System.Drawing.Brushes.Black, 60, 55)
-        ev.Graphics.DrawString("Kayıt No: " & ComboBox1.Text, New Font("arial", 10), System.Drawing.Brushes.Black, 60, 70)
+        ev.Graphics.DrawString("Başlama: " & Label5.Text & "   Bitiş: " & Label6.Text, myFont, System.Drawing.Brushes.Black, 60, 55)
+        ev.Graphics.DrawString("Kayıt No: " & ComboBox1.Text, myFont, System.Drawing.Brushes.Black, 60, 70)
 
 
         xzeropoint = 200
@@ -454,7 +466,7 @@ Partial Public Class Form1
             ev.Graphics.DrawLine(myPen, xzeropoint + nextxpoint, yzeropoint, xzeropoint + nextxpoint, yzeropoint - 500)
             ' The x labels split the range from TextBox3 to TextBox4 into tenths. With 0 and 100
             ' the labels are 10, 20 up to 100.
-            ev.Graphics.DrawString(Val(TextBox3.Text) + (v + 1) * (Val(TextBox4.Text) - Val(TextBox3.Text)) / 10, New Font("arial", 10), System.Drawing.Brushes.Black, xzeropoint + nextxpoint - 11, yzeropoint + 9)
+            ev.Graphics.DrawString(Val(TextBox3.Text) + (v + 1) * (Val(TextBox4.Text) - Val(TextBox3.Text)) / 10, myFont, System.Drawing.Brushes.Black, xzeropoint + nextxpoint - 11, yzeropoint + 9)
 
         Next
 
@@ -464,7 +476,7 @@ Partial Public Class Form1
             ev.Graphics.DrawLine(myPen, xzeropoint, yzeropoint - v, xzeropoint + 500, yzeropoint - v)
             ' The y labels are the raw plot units 50 to 500, matching the 500 cap on the B1 field
             ' 8 and B2 values.
-            ev.Graphics.DrawString(v, New Font("arial", 10), System.Drawing.Brushes.Black, xzeropoint - 32, yzeropoint - v - 7)
+            ev.Graphics.DrawString(v, myFont, System.Drawing.Brushes.Black, xzeropoint - 32, yzeropoint - v - 7)
         Next
         myPen.Width = 2
         myPen.Color = System.Drawing.Color.Black
@@ -475,8 +487,9 @@ Partial Public Class Form1
         For v = 0 To ListBox1.Items.Count - 2
 
             ' Item v sits at 500 * v / (end - start). That is one list item per unit of the range,
-            ' so items beyond the range fall right of the chart. TextBox4 must differ from
-            ' TextBox3.
+            ' so items beyond the range fall right of the chart. An empty range (TextBox4 equal to
+            ' TextBox3, or both empty) draws no line.
+            If Val(TextBox4.Text) = Val(TextBox3.Text) Then Exit For
             nextxpoint = 500 * v / (Val(TextBox4.Text) - Val(TextBox3.Text))
             nextypoint = 500 * (v + 1) / (Val(TextBox4.Text) - Val(TextBox3.Text))
             Dim intcoordinat1 As Integer
@@ -492,6 +505,8 @@ Partial Public Class Form1
         Next
         ' The chart always fits on one page.
         ev.HasMorePages = False
+        myPen.Dispose()
+        myFont.Dispose()
     End Sub
 
 
@@ -541,16 +556,16 @@ Partial Public Class Form1
                 MS = AxMSFlexGrid1.Text
                 If sayfa = 0 Then
                     ' The header row is shifted 4 units left of the data rows.
-                    ev.Graphics.DrawString(MS, New Font("arial", 10), System.Drawing.Brushes.Black, 60 + v * 55 - 4, y + sayfa * 16)
+                    ev.Graphics.DrawString(MS, printFont, System.Drawing.Brushes.Black, 60 + v * 55 - 4, y + sayfa * 16)
 
                 Else
-                    ev.Graphics.DrawString(MS, New Font("arial", 10), System.Drawing.Brushes.Black, 60 + v * 55, y + sayfa * 16)
+                    ev.Graphics.DrawString(MS, printFont, System.Drawing.Brushes.Black, 60 + v * 55, y + sayfa * 16)
 
                 End If
             Next
 
         Next
-        ev.HasMorePages = True
+        ev.HasMorePages = False
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports System.Diagnostics
+Imports System.Drawing.Printing
 Imports System.Reflection
 Imports Bririlor
 
@@ -103,6 +104,20 @@ Public Class ProgramTests
         f.AxMSFlexGrid1.Row = r
         f.AxMSFlexGrid1.Col = c
         Return f.AxMSFlexGrid1.Text
+    End Function
+
+    ''' <summary>Prints through Form1's page handler into a preview; gives the page count, stopping at 5.</summary>
+    Private Function Pages(ByVal handler As String) As Integer
+        Dim n As Integer = 0
+        Dim pd As New PrintDocument()
+        pd.PrintController = New PreviewPrintController()
+        AddHandler pd.PrintPage, [Delegate].CreateDelegate(GetType(PrintPageEventHandler), f, handler)
+        AddHandler pd.PrintPage, Sub(s, e)
+                                     n += 1
+                                     If n = 5 Then e.HasMorePages = False
+                                 End Sub
+        pd.Print()
+        Return n
     End Function
 
     ''' <summary>Runs act, closing the message box it opens; gives that box's text, or "".</summary>
@@ -231,6 +246,16 @@ Public Class ProgramTests
         Assert.Matches("1 +10\.5 +20 +30", text)
     End Sub
 
+    ''' <summary>The grid table, and a chart whose range boxes are empty, each print one page.</summary>
+    <Theory>
+    <InlineData("printtext1")>
+    <InlineData("printtext")>
+    Public Sub TheGridTableAndAChartWithAnEmptyRangePrintOnePage(ByVal handler As String)
+        Start()
+        f.ListBox1.Items.AddRange(New Object() {"100", "200", "300"})
+        Assert.Equal(1, Pages(handler))
+    End Sub
+
     <Fact>
     Public Sub P10_WithNoDeviceTheSerialBlocksReportToErrorCatcher1AndTheWindowGoesOn()
         Environment.SetEnvironmentVariable("TALRETOR_COM1", Path.Combine(work, "none"))
@@ -248,7 +273,8 @@ Public Class ProgramTests
     ''' <summary>
     ''' Timer1's parsing, with Button1 disabled so that the reply set in TextBox1 stays: fields of
     ''' B1 scale by 423.24 (capped at 100), the last by (x - 10496) / 30.7; B2 by (x - 1102) / 30.1
-    ''' and (x - 926) / 43.39. A field over five characters or a missing dash ends the parse there.
+    ''' and (x - 926) / 43.39. A field over five characters, empty or not a number, or a missing dash
+    ''' ends the parse there.
     ''' </summary>
     <Theory>
     <InlineData("B1-50000-21162-31743-42324-10581-21162-31743-12031", 1, 100.0)>
@@ -260,6 +286,9 @@ Public Class ProgramTests
     <InlineData("B1_10581-21162-31743-42324-10581-21162-31743-12031", 1, 0.0)>
     <InlineData("B2-2607-5265", 9, 50.0)>
     <InlineData("B2-2607-5265", 10, 0.0)>
+    <InlineData("B1-10581--31743-42324-10581-21162-31743-12031", 1, 25.0)>
+    <InlineData("B1-10581-21162-31743-42324-10581-21162-31743-x", 7, 75.0)>
+    <InlineData("B2-26a7-5265-", 10, 0.0)>
     Public Sub Timer1ParsesB1AndB2Lines(ByVal reply As String, ByVal n As Integer, ByVal expected As Double)
         StartPolling(False, False)
         f.Button1.Enabled = False
