@@ -1,11 +1,11 @@
 #!/bin/bash
-# Starts the program (005_Bririlor) with the device stand-in on COM1, in a work folder that takes its c:\... files.
+# Starts the program (Bririlor) with the device stand-in on COM1, in a work folder that takes its c:\... files.
 # Usage: stubs/run-program.sh [REPLIES_FILE]   (no file: no device on COM1)
 # BRIRILOR_DIR is the work folder (default /tmp/bririlor-run); without DISPLAY the program runs under xvfb-run.
 set -e
 root=$(cd "$(dirname "$0")/.." && pwd)
-exe=$root/005_Bririlor/src/bin/Debug/net48/Bririlor.exe
-[ -f "$exe" ] || dotnet build -v q "$root/005_Bririlor/src/Bririlor.vbproj"
+exe=$root/Bririlor/src/bin/Debug/net48/Bririlor.exe
+[ -f "$exe" ] || dotnet build -v q "$root/Bririlor/src/Bririlor.vbproj"
 replies=${1:+$(realpath "$1")}
 export BRIRILOR_DIR=${BRIRILOR_DIR:-/tmp/bririlor-run}
 export TALRETOR_COM1=${TALRETOR_COM1:-$BRIRILOR_DIR/com1}
