@@ -1,0 +1,35 @@
+using System;
+
+namespace TalroRix.ADSI
+{
+	/// <summary>
+	/// Collection editor class for PropertyStruct
+	/// </summary>
+	public class PropertyArrayEditor : System.ComponentModel.Design.CollectionEditor
+	{
+		public PropertyArrayEditor(Type type) : base(type) {}
+
+		protected override Type CreateCollectionItemType()
+		{
+			return typeof(PropertyStruct);
+		}
+
+		protected override object CreateInstance(Type itemType)
+		{
+			object obj = null;			
+			if(itemType.Equals(typeof(PropertyStruct)))
+			{
+				// New items in the collection editor start with an empty name and an empty string
+				// value rather than null.
+				PropertyStruct p = new PropertyStruct("", "");			
+				obj = p;			
+			}		
+			else		
+			{			
+				obj = base.CreateInstance(itemType);		
+			}
+			return obj;
+		}
+
+	}
+}
