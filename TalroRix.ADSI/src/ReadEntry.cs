@@ -19,7 +19,7 @@ namespace TalroRix.ADSI
 	public class ReadEntry : Component
 	{
 		#region private variables
-		private EventHandler m = null;
+		private EventHandler DataReadyEvent = null;
 		private System.DirectoryServices.DirectoryEntry m_Entry = null;
 		private string m_strProperty = "";
 		private string m_strEntryName = "";
@@ -81,7 +81,7 @@ namespace TalroRix.ADSI
 			{
 		
 				// DataReady handlers are raised here only after a run that succeeded.
-				RaiseEvent(this.m, 1);
+				RaiseEvent(this.DataReadyEvent, 1);
 			}
 		}
 		#endregion
@@ -138,11 +138,11 @@ namespace TalroRix.ADSI
 			// the delegate one at a time.
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			add {
-				m += value;
+				DataReadyEvent += value;
 			}
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			remove {
-				m -= value;
+				DataReadyEvent -= value;
 			}
 		}
 	}
