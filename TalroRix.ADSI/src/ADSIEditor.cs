@@ -28,24 +28,24 @@ namespace TalroRix.ADSI
             if (comp is CreateEntry)
             {
                 CreateEntryPpg ppg = new CreateEntryPpg();
-                CreateEntry fc = comp as CreateEntry;
-                ppg.Path = fc.Path;
-                ppg.EntryName = fc.EntryName;
-                ppg.ClassName = fc.ClassName;
+                CreateEntry createEntry = comp as CreateEntry;
+                ppg.Path = createEntry.Path;
+                ppg.EntryName = createEntry.EntryName;
+                ppg.ClassName = createEntry.ClassName;
                 // PropertyArray is handed over as the same object, so edits the page makes to its
                 // contents reach the component even if Cancel is pressed.
-                ppg.PropertyArray = fc.PropertyArray;
-                ppg.ButtonText = fc.ButtonText;
+                ppg.PropertyArray = createEntry.PropertyArray;
+                ppg.ButtonText = createEntry.ButtonText;
                 // ShowDialog blocks until the page closes, so DialogResult is final when read
                 // below.
                 ppg.ShowDialog();
                 if (ppg.DialogResult == DialogResult.OK)
                 {
-                    fc.Path = ppg.Path;
-                    fc.EntryName = ppg.EntryName;
-                    fc.ClassName = ppg.ClassName;
-                    fc.PropertyArray = ppg.PropertyArray;
-                    fc.ButtonText = ppg.ButtonText;
+                    createEntry.Path = ppg.Path;
+                    createEntry.EntryName = ppg.EntryName;
+                    createEntry.ClassName = ppg.ClassName;
+                    createEntry.PropertyArray = ppg.PropertyArray;
+                    createEntry.ButtonText = ppg.ButtonText;
                 }
                 ppg.Dispose();
                 // True is returned whether or not OK was pressed, so the result marks a handled

@@ -226,23 +226,23 @@ namespace TalroRix.ADSI
 			{
 				// Only the first term "(field=" is located, and the old value is assumed to run
 				// from just past the "=" up to the next ")". With "(cn=old)", field "cn" and val
-				// "new", n becomes 4, x becomes 7 and the result is "(cn=new)".
-				int n = newString.IndexOf("(" + field + "=");
-				if (n != -1)
+				// "new", index becomes 4, end becomes 7 and the result is "(cn=new)".
+				int index = newString.IndexOf("(" + field + "=");
+				if (index != -1)
 				{
 					// Skips the "(", the field name and the "=" that follows it.
-					n = n + field.Length + 2;
-					int x = newString.IndexOf(")", n);
-					if (x != -1)
+					index = index + field.Length + 2;
+					int end = newString.IndexOf(")", index);
+					if (end != -1)
 					{
-						newString = newString.Remove(n, x - n);
-						newString = newString.Insert(n, val);
+						newString = newString.Remove(index, end - index);
+						newString = newString.Insert(index, val);
 					}
 					else
 					{
 						// No closing parenthesis follows the field, so the value is inserted and a
 						// ")" is appended to close the filter.
-						newString = newString.Insert(n, val) + ")";
+						newString = newString.Insert(index, val) + ")";
 					}
 				}
 				else

@@ -102,22 +102,22 @@ namespace TalroRix.ADSI
 				if(m_TextBoxes != null)
 				{
 					// Text boxes exist only for properties flagged ShowInPropertyPage, so text box
-					// i maps to property nL[i] and not to property i.
-					int Lfor = m_TextBoxes.GetLength(0);
+					// i maps to property nParamIndexArray[i] and not to property i.
+					int nTextBoxes = m_TextBoxes.GetLength(0);
 					int nParams = m_PropertyArray.Count;
 					int j=0;
-					int[] nL = new int[nParams];
+					int[] nParamIndexArray = new int[nParams];
 					for(int i=0;i<nParams;i++)
 					{
 						if(((PropertyStruct)m_PropertyArray[i]).ShowInPropertyPage == true)
 						{
-							nL[j] = i;
+							nParamIndexArray[j] = i;
 							j++;
 						}
 					}
 					// Typed text is copied back into the same list on every get, so reading this
 					// property after the dialog closes returns the user's entries.
-					for(int i=0;i<Lfor;i++)
+					for(int i=0;i<nTextBoxes;i++)
 					{
 						// If the list holds fewer entries than text boxes, a new property is
 						// appended, named after the label, holding the typed text.
@@ -128,7 +128,7 @@ namespace TalroRix.ADSI
 						}
 						else
 						{
-							((PropertyStruct)m_PropertyArray[nL[i]]).Value = m_TextBoxes[i].Text;
+							((PropertyStruct)m_PropertyArray[nParamIndexArray[i]]).Value = m_TextBoxes[i].Text;
 						}
 					}
 				}

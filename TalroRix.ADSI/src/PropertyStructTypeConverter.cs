@@ -62,9 +62,9 @@ namespace TalroRix.ADSI
 				{
 					Type type = value.GetType();
 					string name = type.GetProperty("Name").GetValue(value, null).ToString();
-					object m_value = type.GetProperty("Value").GetValue(value, null);
+					object val = type.GetProperty("Value").GetValue(value, null);
 					bool show = (bool)type.GetProperty("ShowInPropertyPage").GetValue(value, null);
-					atts = new object[] {name, m_value, show};				
+					atts = new object[] {name, val, show};				
 				}
 				else
 				{
