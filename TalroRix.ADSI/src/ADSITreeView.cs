@@ -161,8 +161,7 @@ namespace TalroRix.ADSI
 					// The binding failure is rethrown as an argument error naming the Path input,
 					// with the original exception kept as the inner exception. RunBlock turns it
 					// into the status text.
-					ArgumentException agex = new ArgumentException("The Path, " + path + ", could not be found, please check to make sure it is correct.", "Path", ex);
-					throw agex;
+					throw new ArgumentException("The Path, " + path + ", could not be found, please check to make sure it is correct.", "Path", ex);
 				}
                 // Only entry nodes carry a DirectoryEntry as NodeObject. Detail nodes created in
                 // AddDetailNodes carry none, and GetParentEntry relies on that difference.
@@ -270,11 +269,7 @@ namespace TalroRix.ADSI
 				}
 				else
 				{
-					nodeval = GetParentEntry((ObjectNode)node.Parent);
-					if (nodeval is DirectoryEntry)
-					{
-						de = (DirectoryEntry)nodeval;
-					}
+					de = GetParentEntry((ObjectNode)node.Parent);
 				}
 			}
 			catch (Exception){}

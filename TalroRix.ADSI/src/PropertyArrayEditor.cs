@@ -21,8 +21,7 @@ namespace TalroRix.ADSI
 			{
 				// New items in the collection editor start with an empty name and an empty string
 				// value rather than null.
-				PropertyStruct p = new PropertyStruct("", "");			
-				obj = p;			
+				obj = new PropertyStruct("", "");			
 			}		
 			else		
 			{			

@@ -23,8 +23,7 @@ namespace TalroRix.ADSI
 		/// </summary>
 		public override PropertyDescriptorCollection GetProperties(ITypeDescriptorContext context, object value, Attribute[] attributes)
 		{
-			PropertyDescriptorCollection col = TypeDescriptor.GetProperties(value, attributes);
-			return col;
+			return TypeDescriptor.GetProperties(value, attributes);
 		}
 
 		/// <summary>
