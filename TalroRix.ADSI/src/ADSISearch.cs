@@ -47,8 +47,8 @@ namespace TalroRix.ADSI
             AddPin("SearchField", PinType.DataIn, PinGroup.None);
             AddPin("SearchString", PinType.DataIn, PinGroup.None);
             // Entries and Count share group 1, which DataReady's RaiseEvent marks valid together.
-            AddPin("Entries", PinType.DataOut, 1);
-            AddPin("Count", PinType.DataOut, 1);
+            AddPin("Entries", PinType.DataOut, PinGroup.Output);
+            AddPin("Count", PinType.DataOut, PinGroup.Output);
         }
 
         /// <summary>
@@ -59,7 +59,7 @@ namespace TalroRix.ADSI
             // The compared text must match m_status exactly, without its trailing period; the base
             // constructor sets "No Errors." with a period, so that value does not match here.
             if (m_status == "No Errors")
-                RaiseEvent(DataReady, 1);
+                RaiseEvent(DataReady, RunStyle.Normal);
         }
 
         /// <summary>

@@ -34,8 +34,8 @@ namespace TalroRix.ADSI
 			//Define Pins
 			AddPin("Entry", PinType.Double	, PinGroup.None);
 			AddPin("PropertyName"		, PinType.Double	, PinGroup.None);
-			AddPin("Value"		, PinType.Variant	, 1);
-			AddPin("EntryName"	, PinType.Variant	, 1);
+			AddPin("Value"		, PinType.Variant	, PinGroup.Output);
+			AddPin("EntryName"	, PinType.Variant	, PinGroup.Output);
 		}
 
 		#region Block Method overrides
@@ -81,7 +81,7 @@ namespace TalroRix.ADSI
 			{
 		
 				// DataReady handlers are raised here only after a run that succeeded.
-				RaiseEvent(this.DataReadyEvent, 1);
+				RaiseEvent(this.DataReadyEvent, RunStyle.Normal);
 			}
 		}
 		#endregion
