@@ -46,20 +46,20 @@ namespace TalroRix.Arrays
 					{
 						if(m_TempArray.Length == 0)
 						{
-							m_ColumnNumber = 0;
+							m_ArrayNumber = 0;
 						}
 						else
 						{
-							m_ColumnNumber = 1;
+							m_ArrayNumber = 1;
 						}
 					}
 					else
 					{
-						m_ColumnNumber = m_TempArray.GetLength(0);
+						m_ArrayNumber = m_TempArray.GetLength(0);
 					}
 				}
 
-				// m_ColumnNumber must be set before the base setter runs, because the base setter
+				// m_ArrayNumber must be set before the base setter runs, because the base setter
 				// does the merge.
 				base.InputArray = value;
 			}

@@ -26,10 +26,10 @@ namespace TalroRix.Arrays
 		[Description("The array number in which to insert the new array into.")]
 		public int ArrayNumber 
 		{
-			get { return m_ColumnNumber; }
+			get { return m_ArrayNumber; }
 			set 
 			{ 
-				m_ColumnNumber = Math.Max(0, value); 
+				m_ArrayNumber = Math.Max(0, value); 
 				PropertySet("ArrayNumber");
 			}
 		}

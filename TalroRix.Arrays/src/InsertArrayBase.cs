@@ -16,7 +16,7 @@ namespace TalroRix.Arrays
 	public class InsertArrayBase:Component
 	{
 		protected Array m_InputArray = null;
-		protected int m_ColumnNumber = 0;
+		protected int m_ArrayNumber = 0;
 
 		protected bool m_ClearOnOutput = true;
 		protected bool m_Overwrite = false;
@@ -119,20 +119,20 @@ namespace TalroRix.Arrays
 					// Insert mode is used unless Overwrite is set and the input fits inside the
 					// existing rows; an overwrite that would run past the end falls back to
 					// inserting.
-					if(!m_Overwrite || (m_ColumnNumber+inputRows) > tempRows)
+					if(!m_Overwrite || (m_ArrayNumber+inputRows) > tempRows)
 					{
 						// --- Insert rows
 						Array tempArray;
 						//Decide what the size of the array will be
 						columns = System.Math.Max(inputColumns,tempColumns);
 
-						// When m_ColumnNumber lies past the existing rows, the gap rows are
+						// When m_ArrayNumber lies past the existing rows, the gap rows are
 						// created and filled with FillValue. Example: 2 existing rows,
-						// m_ColumnNumber 5 and 1 input row give 6 rows.
-						if((m_ColumnNumber == 0) || (m_ColumnNumber <= tempRows))
+						// m_ArrayNumber 5 and 1 input row give 6 rows.
+						if((m_ArrayNumber == 0) || (m_ArrayNumber <= tempRows))
 							rows = inputRows+tempRows;
 						else
-							rows = m_ColumnNumber+inputRows;
+							rows = m_ArrayNumber+inputRows;
 						
 					
 						// A single row is stored as a 1-D array, so every SetValue below must pick
@@ -149,7 +149,7 @@ namespace TalroRix.Arrays
 							for(j=0; j < columns; j++)
 							{
 								//--- If index row is less than the row index to start at
-								if(i < m_ColumnNumber)
+								if(i < m_ArrayNumber)
 								{
 									//--- If index row is also less than the number of rows in the current temp array
 									if(i < tempRows) 
@@ -190,7 +190,7 @@ namespace TalroRix.Arrays
 								//--- If the index row is more than or equal to the index number of rows to 
                                 //--- start to insert rows but the index is less than the row index 
                                 //--- to start at with respect to the number of rows the user wants to "insert"
-								else if(i < (m_ColumnNumber+inputRows))
+								else if(i < (m_ArrayNumber+inputRows))
 								{ 
 									if(j < inputColumns)
 									{
@@ -199,7 +199,7 @@ namespace TalroRix.Arrays
 										else if(inputRows < 2 && rows > 1)
                                            tempArray.SetValue(m_InputArray.GetValue(j),i,j);
 										else
-                                           tempArray.SetValue(m_InputArray.GetValue(i-m_ColumnNumber,j),i,j);
+                                           tempArray.SetValue(m_InputArray.GetValue(i-m_ArrayNumber,j),i,j);
 									}
 									else 
 									{
@@ -209,7 +209,7 @@ namespace TalroRix.Arrays
                                            tempArray.SetValue(m_fillValue,i,j);
 									}	
 								}
-								else if(m_ColumnNumber < tempRows)
+								else if(m_ArrayNumber < tempRows)
 								{
 									if(j < tempColumns)
 									{
@@ -251,10 +251,10 @@ namespace TalroRix.Arrays
 
 						// Overwrite keeps the row count unless the write position lies beyond the
 						// existing rows.
-						if(m_ColumnNumber <= tempRows)
+						if(m_ArrayNumber <= tempRows)
 							rows = tempRows;
 						else
-							rows = m_ColumnNumber+inputRows;
+							rows = m_ArrayNumber+inputRows;
 								
 					
 						if(rows == 1)
@@ -290,7 +290,7 @@ namespace TalroRix.Arrays
 							}
 						}
 
-						// Input rows replace the rows starting at m_ColumnNumber; the existing
+						// Input rows replace the rows starting at m_ArrayNumber; the existing
 						// rows were copied first so rows outside that window survive.
 						for(i=0; i < inputRows; i++)
 						{
@@ -306,11 +306,11 @@ namespace TalroRix.Arrays
 								if(inputRows < 2 && rows < 2)
 										   tempArray.SetValue(m_InputArray.GetValue(j),j);
 									else if(inputRows < 2 && rows > 1)
-                                           tempArray.SetValue(m_InputArray.GetValue(j),m_ColumnNumber+i,j);
+                                           tempArray.SetValue(m_InputArray.GetValue(j),m_ArrayNumber+i,j);
 									else
                                            //--- set the the temporay array to the value of 
 										   //--- the input array
-                                           tempArray.SetValue(m_InputArray.GetValue(i,j),m_ColumnNumber+i,j);
+                                           tempArray.SetValue(m_InputArray.GetValue(i,j),m_ArrayNumber+i,j);
 								}
 
 								//--- If the index column is NOT less than the number of columns
@@ -320,7 +320,7 @@ namespace TalroRix.Arrays
 									if(rows < 2)
                                            tempArray.SetValue(m_fillValue,j);
 									else
-                                           tempArray.SetValue(m_fillValue,m_ColumnNumber+i,j);
+                                           tempArray.SetValue(m_fillValue,m_ArrayNumber+i,j);
 								}
 							}
 						}
