@@ -82,20 +82,20 @@ namespace TalroRix.Arrays
 							m_Array.GetLength(0) <= m_nArrayNumber || 
 							m_Array.GetLength(1) <= m_nArrayIndex)
 						{
-							int newRank1, newRank2;
+							int newRows, newColumns;
 							if(m_Array.Rank <= 1)
 							{
-								newRank1 = m_nArrayNumber+1;
-								newRank2 = Math.Max(m_Array.GetLength(0),m_nArrayIndex+1);
+								newRows = m_nArrayNumber+1;
+								newColumns = Math.Max(m_Array.GetLength(0),m_nArrayIndex+1);
 
 							}
 							else
 							{
-								newRank1 = Math.Max(m_Array.GetLength(0), m_nArrayNumber+1);
-								newRank2 = Math.Max(m_Array.GetLength(1), m_nArrayIndex+1);
+								newRows = Math.Max(m_Array.GetLength(0), m_nArrayNumber+1);
+								newColumns = Math.Max(m_Array.GetLength(1), m_nArrayIndex+1);
 							}
 							
-							object[,] newarray = new Object[newRank1, newRank2];
+							object[,] newarray = new Object[newRows, newColumns];
 
 							if(m_Array.Rank <= 1)
 							{
@@ -155,9 +155,9 @@ namespace TalroRix.Arrays
 					int rank = ((Array)value).Rank;
 					if(rank > 1)
 					{
-						int rank1 = ((Array)value).GetLength(0);
-						int rank2 = ((Array)value).GetLength(1);
-						m_Array = new Object[rank1,rank2];
+						int rows = ((Array)value).GetLength(0);
+						int columns = ((Array)value).GetLength(1);
+						m_Array = new Object[rows,columns];
 					}
 					else
 						m_Array = new Object [((Array)value).GetLength(0)];
