@@ -85,20 +85,20 @@ namespace TalroRix.Arrays
 
 						for(int i = m_StartIndex;i < rows; i++)
 						{
-							object test = m_InputArray.GetValue(i);
+							object inputValue = m_InputArray.GetValue(i);
 							// A null element matches no search value and is skipped.
-							if(test == null)
+							if(inputValue == null)
 								continue;
 							// The search value is converted to each element's type before
 							// comparing, so a numeric search value can match a string or another
 							// numeric type.
-							typeSearch = test.GetType();
+							typeSearch = inputValue.GetType();
 
 							try
 							{
-								object checkType = Convert.ChangeType(m_SearchValue,typeSearch);
+								object searchValue = Convert.ChangeType(m_SearchValue,typeSearch);
 
-								if(test.Equals(checkType))
+								if(inputValue.Equals(searchValue))
 								{
 									m_Index = i;
 									m_valueFound = true;
