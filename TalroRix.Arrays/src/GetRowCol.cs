@@ -62,7 +62,7 @@ namespace TalroRix.Arrays
 				}
 				try
 				{
-					if (value != (object)m_InputArray)
+					if (value != m_InputArray)
 					{
 						m_startRow = m_saveRow;
 						m_startCol = m_saveCol;
@@ -228,7 +228,7 @@ namespace TalroRix.Arrays
 						}
 						for (int i=innerLoopStart; i<rowlength; i++)
 						{
-							object inputValue = (object)m_InputArray.GetValue(j, i);
+							object inputValue = m_InputArray.GetValue(j, i);
 							// A null element matches no search value and is skipped.
 							if (inputValue == null)
 								continue;
@@ -270,7 +270,7 @@ namespace TalroRix.Arrays
 				{
 					for (int i=m_startRow; i<rowlength; i++)
 					{
-						object inputValue = (object)m_InputArray.GetValue(i);
+						object inputValue = m_InputArray.GetValue(i);
 						if (inputValue == null)
 							continue;
 						t = inputValue.GetType();
