@@ -51,8 +51,7 @@ namespace TalroRix.Arrays
 				//Check if an array was sent with the method call- proceed only if an array is received
 				if(m_Array == null)
 				{
-					System.ArgumentException ex = new System.ArgumentException("Array property does not contain an array.","Array");
-					throw ex;
+					throw new System.ArgumentException("Array property does not contain an array.","Array");
 				}
 
 				// For a 2-D array ArrayNumber selects the row and ArrayIndex the column; a 1-D
@@ -67,8 +66,7 @@ namespace TalroRix.Arrays
 				}
 				else
 				{
-					System.IndexOutOfRangeException ex = new System.IndexOutOfRangeException("Index was outside the bounds of the array.");
-					throw ex;
+					throw new System.IndexOutOfRangeException("Index was outside the bounds of the array.");
 				}					
 			
 			}

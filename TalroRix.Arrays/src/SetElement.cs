@@ -59,9 +59,8 @@ namespace TalroRix.Arrays
 
 				if(m_Array == null)
 				{
-					ArgumentException argExc = new ArgumentException("Array In property does not contain an array.",
+					throw new ArgumentException("Array In property does not contain an array.",
 						"ArrayIn");
-					throw argExc;
 				}
 
 				if(m_Array.Rank <= 1 && m_nArrayNumber < 1)
