@@ -42,8 +42,8 @@ namespace TalreTor{
 			AddPin("CommPort", PinType.Input, PinGroup.None);
 
 			AddPin("ResponseLength", PinType.Input, PinGroup.None);
-			AddPin("Response", PinType.Output, (int)PinGroup.Input1);
-			AddPin("AmountRead", PinType.Output, (int)PinGroup.Input1);
+			AddPin("Response", PinType.Output, PinGroup.Input1);
+			AddPin("AmountRead", PinType.Output, PinGroup.Input1);
 
 			// Elapsed is raised on a thread-pool thread. It only sets m_bDoneReading, which the
 			// read loop polls.
@@ -169,12 +169,12 @@ namespace TalreTor{
 				if(!CommPort.Opened)
 				{
 					
-					CommPort.SetBaudRate((int)BaudLookUp[(int)m_BaudRate]);
-					CommPort.SetByteSize((byte)WordSizeLookUp[(int)m_DataBits]);
-					CommPort.SetParity((byte)ParityLookUp[(int)m_Parity]);
-					CommPort.SetPortNum((int)m_CommPort);
-					CommPort.SetReadTimeOut((int)(-1));
-					CommPort.SetStopBits((byte)StopBitsLookUp[(int)m_StopBits]);
+					CommPort.SetBaudRate(BaudLookUp[(int)m_BaudRate]);
+					CommPort.SetByteSize(WordSizeLookUp[(int)m_DataBits]);
+					CommPort.SetParity(ParityLookUp[(int)m_Parity]);
+					CommPort.SetPortNum(m_CommPort);
+					CommPort.SetReadTimeOut(-1);
+					CommPort.SetStopBits(StopBitsLookUp[(int)m_StopBits]);
 					CommPort.SetFlowControl((byte)m_FlowControl);
 					CommPort.Open();
 				}
@@ -300,8 +300,7 @@ namespace TalreTor{
 					// a terminator and nothing received still ends with no error.
 					if(m_ResponseLength>0 && m_AmountRead<=0)
 					{
-						ApplicationException e=new ApplicationException("Nothing was read from port");
-						throw e;
+						throw new ApplicationException("Nothing was read from port");
 					}
 				}
 			}
@@ -387,7 +386,7 @@ namespace TalreTor{
 		{
 			if(m_status=="No Errors" && m_AmountRead>0)
 			{
-				RaiseEvent(DataReady,(int)PinGroup.Input1);
+				RaiseEvent(DataReady,PinGroup.Input1);
 			}
 		}
 		protected override bool ShowPropertyPages(){
