@@ -163,23 +163,23 @@ namespace TalreTor{
 			m_status ="No Errors";
 			// Settings are applied only when the port is not already open. A port left open by an
 			// earlier run keeps its old settings.
-			Win32Comm CommPort=Comm.GetWin32Comm(m_CommPort);
+			Win32Comm Port=Comm.GetWin32Comm(m_CommPort);
 			try
 			{
-				if(!CommPort.Opened)
+				if(!Port.Opened)
 				{
 					
-					CommPort.SetBaudRate(BaudLookUp[(int)m_BaudRate]);
-					CommPort.SetByteSize(WordSizeLookUp[(int)m_DataBits]);
-					CommPort.SetParity(ParityLookUp[(int)m_Parity]);
-					CommPort.SetPortNum(m_CommPort);
-					CommPort.SetReadTimeOut(-1);
-					CommPort.SetStopBits(StopBitsLookUp[(int)m_StopBits]);
-					CommPort.SetFlowControl((byte)m_FlowControl);
-					CommPort.Open();
+					Port.SetBaudRate(BaudLookUp[(int)m_BaudRate]);
+					Port.SetByteSize(WordSizeLookUp[(int)m_DataBits]);
+					Port.SetParity(ParityLookUp[(int)m_Parity]);
+					Port.SetPortNum(m_CommPort);
+					Port.SetReadTimeOut(-1);
+					Port.SetStopBits(StopBitsLookUp[(int)m_StopBits]);
+					Port.SetFlowControl((byte)m_FlowControl);
+					Port.Open();
 				}
 
-				if(CommPort.Opened)
+				if(Port.Opened)
 				{
 					m_bDoneReading=false;
 					// A timeout of zero or less starts no timer. The loop then ends only on
@@ -204,11 +204,11 @@ namespace TalreTor{
 						YieldBlock();
 						// Reads one byte at a time so a terminator is found as soon as it arrives.
 						// A read that returns no byte just loops again.
-						byte[] TmpBytes=CommPort.Read(1);
+						byte[] TmpBytes=Port.Read(1);
 						if(TmpBytes.Length==1)
 						{
 							m_CurrentBytes=GetCurrentBytes(m_CurrentBytes,TmpBytes);
-							AmountRead+=CommPort.AmountRead;
+							AmountRead+=Port.AmountRead;
 							if(m_TerminatorType==TerminatorTypeValues.None)
 							{
 								// Exact equality: with length 5, the loop stops after the fifth
@@ -313,9 +313,9 @@ namespace TalreTor{
 			{
 				// Runs after errors too, so CloseOnRead always frees the port once the read
 				// attempt ends.
-				if(m_CloseOnRead && CommPort!=null && CommPort.Opened)
+				if(m_CloseOnRead && Port!=null && Port.Opened)
 				{
-					CommPort.Close();
+					Port.Close();
 				}
 			}
 	
