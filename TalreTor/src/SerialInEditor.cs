@@ -53,23 +53,17 @@ namespace TalreTor
 						MessageBox.Show("ReadTimeOut and ResponseLength must be whole numbers from -32768 to 32767; no setting was changed.","SerialIn");
 						return false;
 					}
-					int TerminatorTypeIndex=frm.comboBox6.SelectedIndex;
-					Instrument.TerminatorType=(TerminatorTypeValues)TerminatorTypeIndex;				
+					Instrument.TerminatorType=(TerminatorTypeValues)frm.comboBox6.SelectedIndex;				
 					Instrument.CommPort=(int)frm.numericUpDown1.Value;
 					Instrument.ReadTimeOut=Int16.Parse(frm.textBox3.Text);
 					// Because this is parsed as Int16, the largest length that can be entered is
 					// 32767.
 					Instrument.ResponseLength=Int16.Parse(frm.textBox4.Text);
-					int intBaudIndex=frm.comboBox1.SelectedIndex;
-					Instrument.BaudRate=(BaudValues)intBaudIndex;
-					int intParityIndex=frm.comboBox2.SelectedIndex;
-					Instrument.Parity=(ParityValues)intParityIndex;
-					int intDataBitsIndex=frm.comboBox3.SelectedIndex;
-					Instrument.DataBits=(DataBitsValues)intDataBitsIndex;
-					int intStopBitsIndex=frm.comboBox4.SelectedIndex;
-					Instrument.StopBits=(StopBitsValues)intStopBitsIndex;
-					int intFlowControlIndex=frm.comboBox5.SelectedIndex;
-					Instrument.FlowControl=(FlowControlValues)intFlowControlIndex;
+					Instrument.BaudRate=(BaudValues)frm.comboBox1.SelectedIndex;
+					Instrument.Parity=(ParityValues)frm.comboBox2.SelectedIndex;
+					Instrument.DataBits=(DataBitsValues)frm.comboBox3.SelectedIndex;
+					Instrument.StopBits=(StopBitsValues)frm.comboBox4.SelectedIndex;
+					Instrument.FlowControl=(FlowControlValues)frm.comboBox5.SelectedIndex;
 					Instrument.CloseOnRead=frm.checkBox1.Checked;
 					// Index 0 means String and any other index means ByteArray.
 					if(frm.comboBox9.SelectedIndex==0)
