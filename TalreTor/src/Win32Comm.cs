@@ -202,12 +202,12 @@ namespace TalreTor
 			{
 				// FlowControl follows FlowControlValues: 1 is HARDWARE, 2 is XONXOFF, and any
 				// other value falls to the default case.
-				case 1:
+				case (byte)FlowControlValues.HARDWARE:
 					//Hardware flow control
 					//CTS, DSR and RLSD are in holding area
 					dcb.flags |= 0x0000202C;
 					break;
-				case 2:
+				case (byte)FlowControlValues.XONXOFF:
 					//Software flow control
 					dcb.XonChar = (char)0x11;	//Ctrl + Q
 					dcb.XoffChar = (char)0x13;  //Ctrl+S
