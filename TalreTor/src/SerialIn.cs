@@ -326,17 +326,17 @@ namespace TalreTor{
 		/// </summary>
 		protected byte[] GetCurrentBytes(byte[] previous, byte[] current)
 		{
-			int AmountInArry=0;
+			int AmountInArray=0;
 			if (previous!=null)
 			{
-				AmountInArry+=previous.Length;
+				AmountInArray+=previous.Length;
 			}
 			if (current!=null)
 			{
-				AmountInArry+=current.Length;
+				AmountInArray+=current.Length;
 			}
-			if(AmountInArry==0) return null;
-			byte[] b= new byte[AmountInArry];
+			if(AmountInArray==0) return null;
+			byte[] b= new byte[AmountInArray];
 			int pos=0;
 			if(previous!=null)
 			{
