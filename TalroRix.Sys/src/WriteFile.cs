@@ -207,7 +207,7 @@ namespace TalroRix.Sys
 			{
 				m_ReplaceExisting = value;
 				// Any option other than the zero value marks the next open as a replacement.
-				if (m_ReplaceExisting == 0)
+				if (m_ReplaceExisting == REPLACE_OPTIONS.NoReplace)
 				{
 					m_bReplace = false;
 				}
@@ -543,7 +543,7 @@ namespace TalroRix.Sys
 			// the new file replaces any old one of that name when a replace option is set.
 			if (m_nMaxLinesPerFile != 0 && m_nLineCount >= m_nMaxLinesPerFile)
 			{
-				if (m_ReplaceExisting != 0)
+				if (m_ReplaceExisting != REPLACE_OPTIONS.NoReplace)
 				{
 					m_bReplace = true;
 				}
