@@ -49,9 +49,8 @@ namespace TalroRix.Sys
 			m_status = "No Errors";
 			try
 			{
-				System.DateTime time = new System.DateTime();
 				// Read the clock once so both outputs describe the same instant.
-				time = System.DateTime.Now;
+				System.DateTime time = System.DateTime.Now;
 				// Numeric output passes on the System.DateTime value itself, while every other
 				// format produces a string.
 				if(m_Format1 == FORMAT_TYPE.NumericDateTime)

@@ -76,8 +76,7 @@ namespace TalroRix.Sys
 				// A null value is reported as an error rather than writing an empty line.
 				if (m_Value == null)
 				{
-					ArgumentException ex = new ArgumentException("Value cannot be null.", "Value");
-					throw ex;
+					throw new ArgumentException("Value cannot be null.", "Value");
 				}
 				sw = OpenFile();
 				if (sw != null)
@@ -610,8 +609,7 @@ namespace TalroRix.Sys
 			string strFileName		= FileName;
 			if (FileName.IndexOf("@") != -1)
 			{
-				System.DateTime dt = new System.DateTime();
-				dt = System.DateTime.Now;
+				System.DateTime dt = System.DateTime.Now;
 				strFileName		= FileName.Replace("@", dt.ToString("MMddyy"));
 			}
 
