@@ -182,12 +182,12 @@ namespace TalroRix.Sys
 							else 
 							{
 								// Output will be a row vector
-								string[] str1 = new string[(uint)maxItems];
-								double[] dbl1 = new double[(uint)maxItems];
+								string[] str1 = new string[maxItems];
+								double[] dbl1 = new double[maxItems];
 								bool foundNonDouble = false;
 								for(int j=0;j<maxItems;j++) 
 								{
-									str1[j] = (string)((System.Collections.Specialized.StringCollection)lines[0])[j];
+									str1[j] = ((System.Collections.Specialized.StringCollection)lines[0])[j];
 
 									try 
 									{
@@ -213,12 +213,12 @@ namespace TalroRix.Sys
 							if (maxItems == 1) 
 							{
 								// Output will be a column vector
-								string[] str2 = new string[(uint)linesProcessed];
-								double[] dbl2 = new double[(uint)linesProcessed];
+								string[] str2 = new string[linesProcessed];
+								double[] dbl2 = new double[linesProcessed];
 								bool foundNonDouble = false;
 								for(int i=0;i<linesProcessed;i++) 
 								{
-									str2[i] = (string)((System.Collections.Specialized.StringCollection)lines[i])[0];
+									str2[i] = ((System.Collections.Specialized.StringCollection)lines[i])[0];
 									if (!foundNonDouble) 
 									{
 										try 
@@ -243,8 +243,8 @@ namespace TalroRix.Sys
 							else 
 							{
 								// Output will be a matrix
-								string[,] str3 = new string[(uint)linesProcessed,(uint)maxItems];
-								double[,] dbl3 = new double[(uint)linesProcessed,(uint)maxItems];
+								string[,] str3 = new string[linesProcessed,maxItems];
+								double[,] dbl3 = new double[linesProcessed,maxItems];
 								bool foundNonDouble = false;
 								for(int i=0;i<linesProcessed;i++) 
 								{
@@ -253,7 +253,7 @@ namespace TalroRix.Sys
 									// matrix.
 									for(int j=0;j<((System.Collections.Specialized.StringCollection)lines[i]).Count;j++) 
 									{
-										str3[i,j] = (string)((System.Collections.Specialized.StringCollection)lines[i])[j];
+										str3[i,j] = ((System.Collections.Specialized.StringCollection)lines[i])[j];
 										if (!foundNonDouble) 
 										{
 											try 

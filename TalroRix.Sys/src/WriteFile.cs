@@ -349,7 +349,7 @@ namespace TalroRix.Sys
 			string strType;
 			if (obj.GetType().IsArray)
 			{
-				strType = ((Array)obj).GetType().GetElementType().Name;
+				strType = obj.GetType().GetElementType().Name;
 			}
 			else
 			{
