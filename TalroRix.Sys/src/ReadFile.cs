@@ -414,8 +414,8 @@ namespace TalroRix.Sys
 		{
 			try 
 			{
-				SystemEditor tye = new SystemEditor();
-				tye.EditComponent(null, this);
+				SystemEditor ppg = new SystemEditor();
+				ppg.EditComponent(null, this);
 			}
 			catch (System.Exception ) 
 			{
@@ -435,7 +435,7 @@ namespace TalroRix.Sys
 			int delimPos = 0;
 			string strBuffer = strLine;
 			string strBufInner;
-			StringCollection smem = new StringCollection();
+			StringCollection items = new StringCollection();
 
 			if (strBuffer != "") 
 			{
@@ -451,23 +451,23 @@ namespace TalroRix.Sys
 					}
 					if (delimPos == -1) 
 					{
-						smem.Add(strBuffer);
+						items.Add(strBuffer);
 						break;
 					}
 					else 
 					{
 						strBufInner = strBuffer.Substring(0, delimPos);
 						strBuffer = strBuffer.Remove(0, delimPos+m_strDelimiter.Length);
-						smem.Add(strBufInner);
+						items.Add(strBufInner);
 					}
 				}
 			} 
 			else 
 			{
-				smem.Add("");
+				items.Add("");
 			}
 
-			return smem;
+			return items;
 		}
 
 		private void InternalCloseFile() 
