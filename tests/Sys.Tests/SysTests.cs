@@ -61,8 +61,8 @@ namespace Sys.Tests
 
 	/// <summary>
 	/// The system blocks on one form. AppendArray1 feeds WriteFile1 exactly as the program's
-	/// AppendArray1 feeds its WriteFile1 (Form1.6.vb, Wire38 and Wire41); the other blocks hand their
-	/// outputs to probes, and Execute1's exit code is Beeper1's duration.
+	/// AppendArray1 feeds its WriteFile1 (Form1.InitializeComponentPart3.vb, Wire38 and Wire41); the
+	/// other blocks hand their outputs to probes, and Execute1's exit code is Beeper1's duration.
 	/// </summary>
 	public class SysForm : Form
 	{
