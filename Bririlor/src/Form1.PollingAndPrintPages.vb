@@ -529,7 +529,7 @@ Partial Public Class Form1
         sayi = 0
 
         ' v is still 0 here, so the date line starts at x = 60.
-        ev.Graphics.DrawString("Tarih: " & CStr(Date.Today.Day) & "/" & CStr(Date.Today.Month) & "/" & CStr(Date.Today.Year) & " " & TimeString, New Font("arial", 10), System.Drawing.Brushes.Black, 60 + v * 55, y - 22)
+        ev.Graphics.DrawString("Tarih: " & Date.Today.Day & "/" & Date.Today.Month & "/" & Date.Today.Year & " " & TimeString, New Font("arial", 10), System.Drawing.Brushes.Black, 60 + v * 55, y - 22)
 
 
         x = 50
