@@ -18,8 +18,8 @@ namespace TalroRix.Sys
 			m_strHelpUrl = @"Controls\System\Date_time_control.htm";
 
 			//add the outputs
-			AddPin("Value1", PinType.Output, 1);
-			AddPin("Value2", PinType.Output, 1);
+			AddPin("Value1", PinType.Output, PinGroup.Output);
+			AddPin("Value2", PinType.Output, PinGroup.Output);
 			AddPin("Status", PinType.Output, PinGroup.Status);
 		}
 		
@@ -75,7 +75,7 @@ namespace TalroRix.Sys
 			// This must exactly match the literal set at the start of RunBlock. Any caught error
 			// replaces it with the exception text, so DataReady is then not raised.
 			if(m_status == "No Errors")
-				RaiseEvent(m_DataReady, 1);
+				RaiseEvent(m_DataReady, RunStyle.Normal);
 		}
 		
 

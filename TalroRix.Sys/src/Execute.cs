@@ -21,7 +21,7 @@ namespace TalroRix.Sys
 			AddPin("Parameters", PinType.Input, PinGroup.None);
 			AddPin("WaitTime", PinType.Input, PinGroup.None);
 			AddPin("Asynchronous", PinType.Input, PinGroup.None);
-			AddPin("Value", PinType.Output, 1);
+			AddPin("Value", PinType.Output, PinGroup.Output);
 			AddPin("Status", PinType.Output, PinGroup.Status);
 		}
 
@@ -125,7 +125,7 @@ namespace TalroRix.Sys
 		protected override void GenerateDataEvents()
 		{
 			if(m_status == "No Errors")
-				RaiseEvent(m_DataReady, 1);
+				RaiseEvent(m_DataReady, RunStyle.Normal);
 		}
 		
 

@@ -36,9 +36,9 @@ namespace TalroRix.Sys
 			AddPin("Path", PinType.StringIn, PinGroup.None);
 			AddPin("Filter", PinType.StringIn, PinGroup.None);
 			AddPin("Break", PinType.Action, PinGroup.None);
-			AddPin("FileName", PinType.StringOut, 1);
-			AddPin("OldFileName", PinType.StringOut, 1);
-			AddPin("ChangeType", PinType.StringOut, 1);
+			AddPin("FileName", PinType.StringOut, PinGroup.Output);
+			AddPin("OldFileName", PinType.StringOut, PinGroup.Output);
+			AddPin("ChangeType", PinType.StringOut, PinGroup.Output);
 
 			m_strHelpUrl = @"Controls\System\File_System_Watcher_component.htm";
 
@@ -368,7 +368,7 @@ namespace TalroRix.Sys
 
 		public void RaiseDataReady()
 		{
-			RaiseEvent(DataReady, 1);
+			RaiseEvent(DataReady, RunStyle.Normal);
 		}
 		#endregion
 	}

@@ -38,8 +38,8 @@ namespace TalroRix.Sys
 			AddPin("FileName", PinType.StringIn, PinGroup.None);
 			AddPin("LineCount", PinType.StringIn, PinGroup.None);
 			AddPin("CloseFile", PinType.ActionIn, PinGroup.None);
-			AddPin("Value", PinType.StringOut, 1);
-			AddPin("EndOfFile", PinType.StringOut, 1);
+			AddPin("Value", PinType.StringOut, PinGroup.Output);
+			AddPin("EndOfFile", PinType.StringOut, PinGroup.Output);
 			AddPin("Status", PinType.StringOut, PinGroup.Status);
 		}
 
@@ -307,7 +307,7 @@ namespace TalroRix.Sys
 		{
 			// DataReady is raised only when the last run set no error message.
 			if (m_status == "No Errors")
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 		}
 
 		#region Visible Properties

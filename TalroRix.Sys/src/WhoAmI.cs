@@ -21,8 +21,8 @@ namespace TalroRix.Sys
 			// Runs before pins are added, so an unlicensed instance never gets its pins.
 			this.CheckLicense();
 			m_strHelpUrl = @"Controls\System\Who_Am_I_control.htm";
-			AddPin("UserName", PinType.Output, 1);
-			AddPin("ComputerName", PinType.Output, 1);
+			AddPin("UserName", PinType.Output, PinGroup.Output);
+			AddPin("ComputerName", PinType.Output, PinGroup.Output);
 		}
 
 		#region Main Body
@@ -54,7 +54,7 @@ namespace TalroRix.Sys
 		{
 			if (m_status == "No Errors")
 			{
-				RaiseEvent(dataReady, 1);
+				RaiseEvent(dataReady, RunStyle.Normal);
 			}
 		}
 		#endregion

@@ -44,7 +44,7 @@ namespace TalroRix.Sys
 			AddPin("Value", PinType.Input, PinGroup.None);
 			AddPin("FileName", PinType.InputEx, PinGroup.None);
 			AddPin("ReplaceExisting", PinType.InputEx, PinGroup.None);
-			AddPin("LineCount", PinType.Output, 1);
+			AddPin("LineCount", PinType.Output, PinGroup.Output);
 			AddPin("Status", PinType.Output, PinGroup.Status);
 		}
 
@@ -143,7 +143,7 @@ namespace TalroRix.Sys
 		{
 			if (m_status == "No Errors")
 			{
-				RaiseEvent(dataReady, 1);
+				RaiseEvent(dataReady, RunStyle.Normal);
 			}
 		}
 		#endregion
