@@ -21,7 +21,7 @@ namespace TalroRix.Arrays
 			//Add DOs
 			AddPin("InputArray",PinType.In,PinGroup.None);
 			AddPin("ClearArray",PinType.CIn,PinGroup.None);
-			AddPin("OutputArray",PinType.CInOut,1);
+			AddPin("OutputArray",PinType.CInOut,PinGroup.Output);
 		}
 
 		#endregion

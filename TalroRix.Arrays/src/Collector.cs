@@ -30,7 +30,7 @@ namespace TalroRix.Arrays
 			AddPin("New",PinType.In,PinGroup.None);
 			AddPin("ArrayIndex",PinType.In,PinGroup.None);
  			AddPin("ClearArray",PinType.CIn,PinGroup.None);
-			AddPin("Array",PinType.CInOut,1);
+			AddPin("Array",PinType.CInOut,PinGroup.Output);
 			AddPin("Status",PinType.CInOut,PinGroup.Status); 
 		}
 
@@ -52,7 +52,7 @@ namespace TalroRix.Arrays
 		{
     		if(m_status == "No Errors")
 			{
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 			}
 
 			if(m_bClearOnOutput)
@@ -162,7 +162,7 @@ namespace TalroRix.Arrays
 			{
 				m_Array = null;
 				m_nArrayIndex = m_nStartArrayIndex;
-                RaiseEvent(DataReady, 1);
+                RaiseEvent(DataReady, RunStyle.Normal);
 			}
 		}
 		#endregion

@@ -31,7 +31,7 @@ namespace TalroRix.Arrays
 
 			AddPin("InputArray1",PinType.In,PinGroup.None);
 			AddPin("InputArray2",PinType.In,PinGroup.None);
- 			AddPin("OutputArray",PinType.CInOut,1);
+ 			AddPin("OutputArray",PinType.CInOut,PinGroup.Output);
 		}
 		#endregion
 
@@ -191,7 +191,7 @@ namespace TalroRix.Arrays
 		protected override void GenerateDataEvents()
 		{
 			if(m_status == "No Errors") //Everythign went OK
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 		}
 
 

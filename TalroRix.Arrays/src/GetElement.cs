@@ -29,7 +29,7 @@ namespace TalroRix.Arrays
 			AddPin("Array",PinType.In,PinGroup.None);
 			AddPin("ArrayIndex",PinType.In,PinGroup.None);
 			AddPin("ArrayNumber",PinType.In,PinGroup.None);
-			AddPin("Element",PinType.CInOut,1);
+			AddPin("Element",PinType.CInOut,PinGroup.Output);
 			AddPin("Status",PinType.CInOut,PinGroup.Status);		
 		}
 		#endregion 
@@ -82,7 +82,7 @@ namespace TalroRix.Arrays
 		protected override void GenerateDataEvents()
 		{
 			if(m_status == "No Errors") //Everythign went OK
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 		}
 		#endregion
 

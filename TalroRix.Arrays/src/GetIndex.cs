@@ -40,7 +40,7 @@ namespace TalroRix.Arrays
 			AddPin("InputArray",PinType.In,PinGroup.None);
 			AddPin("StartIndex",PinType.In,PinGroup.None);
 			AddPin("SearchValue",PinType.In,PinGroup.None);
-            AddPin("Index",PinType.CInOut,1);
+            AddPin("Index",PinType.CInOut,PinGroup.Output);
 			AddPin("NotFound",PinType.CInOut,2);
 
 			m_autoIncrement = true;
@@ -144,7 +144,7 @@ namespace TalroRix.Arrays
 			if(m_status == "No Errors") //Everythign went OK
 			{
 				// NotFoundReady uses pin 2 and DataReady pin 1; only one of them fires per run.
-				if(m_valueFound) RaiseEvent(DataReady, 1);
+				if(m_valueFound) RaiseEvent(DataReady, RunStyle.Normal);
 				else RaiseEvent(NotFoundReady, 2);
 			}
 		}

@@ -38,8 +38,8 @@ namespace TalroRix.Arrays
 			AddPin("SearchValue", PinType.Input,  PinGroup.None);
 			AddPin("StartRow", PinType.Input,  PinGroup.None);
 			AddPin("StartColumn", PinType.Input,  PinGroup.None);
-			AddPin("Row",         PinType.Output, 1   );
-			AddPin("Column",         PinType.Output, 1   );
+			AddPin("Row",         PinType.Output, PinGroup.Output   );
+			AddPin("Column",         PinType.Output, PinGroup.Output   );
 			AddPin("NotFound",    PinType.Output, 2   );			
 
 			m_valueFound = false;
@@ -316,7 +316,7 @@ namespace TalroRix.Arrays
 			{
 				if(m_valueFound) 
 				{
-					RaiseEvent(DataReady, 1);
+					RaiseEvent(DataReady, RunStyle.Normal);
 				}
 				else
 				{

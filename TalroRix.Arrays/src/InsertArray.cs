@@ -18,7 +18,7 @@ namespace TalroRix.Arrays
 			AddPin("InputArray", PinType.Input, PinGroup.None);
 			AddPin("ArrayNumber" , PinType.Input, PinGroup.None);
 			AddPin("ClearArray", PinType.Trigger, PinGroup.None);
-			AddPin("OutputArray", PinType.Output, 1   );
+			AddPin("OutputArray", PinType.Output, PinGroup.Output   );
 
 		}
 

@@ -371,7 +371,7 @@ namespace TalroRix.Arrays
 			{
 				m_OutputArray = null;
 				m_TempArray = new Object[0];
-                RaiseEvent(DataReady, 1);
+                RaiseEvent(DataReady, RunStyle.Normal);
 			}
 		}
 
@@ -405,7 +405,7 @@ namespace TalroRix.Arrays
 		{
 
 			if(m_status == "No Errors") //Everythign went OK
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 
 			// With ClearOnOutput, each run starts a fresh accumulation after DataReady has fired.
 			if(m_ClearOnOutput)

@@ -32,7 +32,7 @@ namespace TalroRix.Arrays
 			AddPin("ArrayNumber", PinType.Input,  PinGroup.None );
 			AddPin("GrowArray", PinType.Input,  PinGroup.None );
 			AddPin("ClearArray", PinType.Trigger, PinGroup.None );
-			AddPin("ArrayOut" , PinType.Output,       1   );
+			AddPin("ArrayOut" , PinType.Output,       PinGroup.Output   );
 			AddPin("Status"   , PinType.Output, PinGroup.Status);
 		}
 
@@ -138,7 +138,7 @@ namespace TalroRix.Arrays
 		{
 			if (m_status == "No Errors")
 			{
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 			}
 		}
 
@@ -238,7 +238,7 @@ namespace TalroRix.Arrays
 			set 
 			{ 
 				m_Array = null;
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 			}
 		}
 	}

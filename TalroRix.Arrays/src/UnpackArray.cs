@@ -30,7 +30,7 @@ namespace TalroRix.Arrays
 
 			AddPin("InputArray",  PinType.Input,  PinGroup.None);
 			AddPin("ArrayNumber", PinType.Input,  PinGroup.None);
-			AddPin("OutputArray", PinType.Output, 1   );			
+			AddPin("OutputArray", PinType.Output, PinGroup.Output   );			
 
 			m_propertyException = new ExceptionNotification();
 			m_operateException = new ExceptionNotification();
@@ -151,7 +151,7 @@ namespace TalroRix.Arrays
 		{
 			if (m_status == "No Errors")
 			{
-				RaiseEvent(DataReady, 1);
+				RaiseEvent(DataReady, RunStyle.Normal);
 			}			
 		}
 	}
